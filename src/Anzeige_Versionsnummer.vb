@@ -1,0 +1,4 @@
+Public Class Anzeige_Versionsnummer
+
+
+End Class
