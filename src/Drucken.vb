@@ -215,7 +215,7 @@ Module Drucken
         ' The Bitmap constructor throws if the logo file is missing or cannot be read as an image.
         ' By then the frame and header are already drawn, but none of the three tables are,
         ' because they come after this call.
-        logo_printed = New Bitmap(file_path + "\folder\ixsara_logo.png")
+        logo_printed = New Bitmap(IO.Path.Combine(file_path, "folder", "ixsara_logo.png"))
 
         Dim punkt1_logo As New Point(picture_offset_x, picture_offset_y)
         Dim punkt2_logo As New Point(picture_offset_x + p_logo_length, picture_offset_y)

@@ -5,28 +5,6 @@ Partial Module interface_GSM_Modem
 
 
 
-    Declare Auto Function GetCommState Lib "kernel32.dll" (ByVal nCid As System.IntPtr, ByRef lpDCB As Structures.DCB) As Boolean
-    Declare Auto Function SetCommState Lib "kernel32.dll" (ByVal nCid As System.IntPtr, ByRef lpDCB As Structures.DCB) As Boolean
-    '---------------------------------------------------------------------
-    'Setting the communication time-outs for a com port
-    '---------------------------------------------------------------------
-    Declare Auto Function SetCommTimeouts Lib "kernel32.dll" (ByVal hFile As System.IntPtr, ByRef lpCommTimeouts As Structures.COMMTIMEOUTS) As Boolean
-
-    '---------------------------------------------------------------------
-    'Reading a byte order from com port
-    '---------------------------------------------------------------------
-    Declare Auto Function ReadFile Lib "kernel32.dll" (ByVal hFile As System.IntPtr, ByVal lpBuffer() As Byte, ByVal nNumberOfBytesToRead As Integer, _
-                                                  ByRef lpNumberOfBytesRead As Integer, ByVal lpOverlapped As Structures.OVERLAPPED) As Boolean
-    '---------------------------------------------------------------------
-    'Transmitting a byte through com port
-    '---------------------------------------------------------------------
-    Declare Function TransmitCommChar Lib "kernel32.dll" (ByVal nCid As System.IntPtr, ByVal kuk As Byte) As Int32
-
-
-    '---------------------------------------------------------------------
-    'Checking if a packet has arrived
-    '---------------------------------------------------------------------
-    Declare Function GetQueueStatus Lib "user32" (ByVal i32Handle As System.IntPtr, ByRef lngRXBytes As Int32) As Int32
 
     '------------------------- Function Receive a frame from modem  Network Wait ------------------
 

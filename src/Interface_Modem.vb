@@ -463,4 +463,34 @@ Module Interface_Modem
         End If
     End Function
 
+    ''' <summary>
+    ''' Reads the controller over the cable: opens comportname, sets 9600 8N1 and a 1000 ms read
+    ''' timeout as the port search does, runs the same exchange as read_cx_modem_comPort and closes
+    ''' the handle again, so command_cx can open the port right after.
+    ''' </summary>
+    Public Function read_cx(ByVal comportname As String)
+        Dim handle As IntPtr = CreateFile(comportname, &HC0000000, 0, IntPtr.Zero, 3, &H80, IntPtr.Zero)
+
+        Dim dcb_setting As Structures.DCB
+        GetCommState(handle, dcb_setting)
+        dcb_setting.DCBlength = 28
+        dcb_setting.BaudRate = 9600
+        dcb_setting.fBitFields = &H1011
+        dcb_setting.XonLim = &H800
+        dcb_setting.XoffLim = &H200
+        dcb_setting.ByteSize = 8
+        dcb_setting.Parity = 0
+        dcb_setting.StopBits = 0
+        dcb_setting.XonChar = &H11
+        dcb_setting.XoffChar = &H13
+        SetCommState(handle, dcb_setting)
+
+        Dim cmsettings As Structures.COMMTIMEOUTS
+        cmsettings.ReadTotalTimeoutConstant = 1000
+        SetCommTimeouts(handle, cmsettings)
+
+        read_cx_modem_comPort(handle)
+        CloseHandle(handle)
+    End Function
+
 End Module

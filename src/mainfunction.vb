@@ -79,7 +79,7 @@ Module mainfunction
     ''' battery, 2 menu lock, 3 buzzer, 4 load, 5 nightlevel, 6 night mode, 7 eveninghours, 8
     ''' morninghours, 9 clear_datalogger.
     ''' </summary>
-    Public Function maincall(settings() As String, to_do As String, springpoint As String, reading_setting As String, ByRef mistake_maincall As Integer)
+    Public Function maincall(setting_array() As String, to_do As String, springpoint As String, reading_setting As String, ByRef mistake_maincall As Integer)
 
         Dim mistake_command As Integer
 
@@ -105,7 +105,7 @@ Module mainfunction
             read_cx(open_comport)
         End If
         If Structures.connection_with = "MODEM" Then
-            read_cx_modem(open_comport)
+            read_cx_modem_comPort(interface_GSM_Modem.handlenumber)
         End If
 
         ' SPRINGPUNKT 2.
