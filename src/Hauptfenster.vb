@@ -122,6 +122,7 @@ Public Class Hauptfenster
             zeilen.Add("load current: " & u.loadcur_f)
             zeilen.Add("PV current: " & u.current_f)
         End If
+        zeilen.Add("load output: " & u.specbits__1 & ", " & u.specbits__2)
         zeilen.Add("temperature internal: " & u.tempint_f & " °C, external: " & u.tempext_f & " °C")
         zeilen.Add("module voltage: " & u.Modulspannung_f & " V")
         zeilen.Add("menuestate: " & d.menuestate__1 & ", " & d.menuestate__2 & ", " & d.menuestate__3 & ", " & d.menuestate__4 & ", " & d.menuestate__5 & ", " & d.menuestate__6)

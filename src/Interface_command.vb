@@ -116,22 +116,22 @@ Module Interface_command
                 buf(6) = &H48
 
 
-                If (dez_value(0) = "0") Then buf(7) = &H30
-                If (dez_value(0) = "1") Then buf(7) = &H31
-                If (dez_value(0) = "2") Then buf(7) = &H32
-                If (dez_value(0) = "3") Then buf(7) = &H33
-                If (dez_value(0) = "4") Then buf(7) = &H34
-                If (dez_value(0) = "5") Then buf(7) = &H35
-                If (dez_value(0) = "6") Then buf(7) = &H36
-                If (dez_value(0) = "7") Then buf(7) = &H37
-                If (dez_value(0) = "8") Then buf(7) = &H38
-                If (dez_value(0) = "9") Then buf(7) = &H39
-                If (dez_value(0) = "A") Then buf(7) = &H41
-                If (dez_value(0) = "B") Then buf(7) = &H42
-                If (dez_value(0) = "C") Then buf(7) = &H43
-                If (dez_value(0) = "D") Then buf(7) = &H44
-                If (dez_value(0) = "E") Then buf(7) = &H45
-                If (dez_value(0) = "F") Then buf(7) = &H46
+                If (dez_value(1) = "0") Then buf(7) = &H30
+                If (dez_value(1) = "1") Then buf(7) = &H31
+                If (dez_value(1) = "2") Then buf(7) = &H32
+                If (dez_value(1) = "3") Then buf(7) = &H33
+                If (dez_value(1) = "4") Then buf(7) = &H34
+                If (dez_value(1) = "5") Then buf(7) = &H35
+                If (dez_value(1) = "6") Then buf(7) = &H36
+                If (dez_value(1) = "7") Then buf(7) = &H37
+                If (dez_value(1) = "8") Then buf(7) = &H38
+                If (dez_value(1) = "9") Then buf(7) = &H39
+                If (dez_value(1) = "A") Then buf(7) = &H41
+                If (dez_value(1) = "B") Then buf(7) = &H42
+                If (dez_value(1) = "C") Then buf(7) = &H43
+                If (dez_value(1) = "D") Then buf(7) = &H44
+                If (dez_value(1) = "E") Then buf(7) = &H45
+                If (dez_value(1) = "F") Then buf(7) = &H46
                 If (dez_value(0) = "0") Then buf(8) = &H30
                 If (dez_value(0) = "1") Then buf(8) = &H31
                 If (dez_value(0) = "2") Then buf(8) = &H32

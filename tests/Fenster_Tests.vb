@@ -31,19 +31,6 @@ Public Class Fenster_Tests
     End Function
 
     <Fact>
-    Public Sub Read_values_are_converted_and_shown()
-        Assert.Equal(0, Laden(New CX_Regler))
-        fenster.Werte_anzeigen()
-        Assert.Contains("serial number: 42 - 32 - 5", fenster.TextBox_Values.Lines)
-        Assert.Contains("version: 21", fenster.TextBox_Values.Lines)
-        Assert.Contains("type: 20 A", fenster.TextBox_Values.Lines)
-        Assert.Contains("SOC: 65 %", fenster.TextBox_Values.Lines)
-        Assert.Contains("battery voltage: " & 12.9 & " V", fenster.TextBox_Values.Lines)
-        ' 10 days logged: day 1 is the logger's day block 3, raw 22 Ah units of a 20 A type.
-        Assert.Equal(CInt(22 * 20 * 4 / 60), final_value_day_1.A_Hin_f)
-    End Sub
-
-    <Fact>
     Public Sub Send_settings_edits_the_menuestate_bits()
         ' No connection: the edits are made and nothing is sent.
         fenster.ComboBox_Connection.SelectedIndex = -1
@@ -63,12 +50,13 @@ Public Class Fenster_Tests
     End Sub
 
     <Fact>
-    Public Sub No_controller_gives_mistake_1_and_keeps_the_values()
-        Dim regler As New CX_Regler
-        Laden(regler)
-        regler.Image(19) = 0
-        regler.Uart(1) = 5
-        Assert.Equal(1, Laden(regler))
+    Public Sub Read_with_no_controller_gives_mistake_1_and_keeps_the_values()
+        Dim mistake As Integer
+        Laden(New CX_Regler)
+        open_comport = "COM9"
+        Structures.connection_with = "CXI"
+        maincall(fenster.setting_array(), "", "", "", mistake)
+        Assert.Equal(1, mistake)
         Assert.Equal(65.0, final_value_data.soc_gerundet_f)
     End Sub
 

@@ -1,0 +1,152 @@
+Imports System.Threading
+
+''' <summary>
+''' Starts a device stand-in (stubs/cx_standin) on a port in the working folder, where the
+''' program opens its ports, and keeps what it prints.
+''' </summary>
+Friend Class Geraet
+    Implements IDisposable
+
+    Private ReadOnly prozess As Process
+    Private ReadOnly zeilen As New List(Of String)
+    Private ReadOnly link As String
+
+    Public Sub New(ByVal port As String, ByVal ParamArray optionen() As String)
+        link = Path.Combine(Environment.CurrentDirectory, port)
+        File.Delete(link)
+        Dim programm As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "cx_standin.exe")
+        Dim info As New ProcessStartInfo("mono", String.Format("""{0}"" --port {1} --dir ""{2}"" {3}", programm, port, Environment.CurrentDirectory, String.Join(" ", optionen)))
+        info.UseShellExecute = False
+        info.RedirectStandardOutput = True
+        prozess = Process.Start(info)
+        AddHandler prozess.OutputDataReceived, Sub(s, e)
+                                                    SyncLock zeilen
+                                                        If e.Data IsNot Nothing Then zeilen.Add(e.Data)
+                                                    End SyncLock
+                                                End Sub
+        prozess.BeginOutputReadLine()
+        For i = 1 To 100
+            If File.Exists(link) Then Exit For
+            Thread.Sleep(100)
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' What the stand-in printed, one line per command received.
+    ''' </summary>
+    Public Function Ausgabe() As List(Of String)
+        Thread.Sleep(300)
+        SyncLock zeilen
+            Return zeilen.ToList()
+        End SyncLock
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        prozess.Kill()
+        prozess.WaitForExit()
+        File.Delete(link)
+    End Sub
+End Class
+
+''' <summary>
+''' The jobs that talk to a controller, through the main window as a user works it, on the
+''' stand-ins of a CX controller and a GSM modem.
+''' </summary>
+Public Class Geraete_Tests
+    Implements IDisposable
+
+    Private ReadOnly fenster As New Hauptfenster()
+
+    Public Sub New()
+        fenster.Show()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        fenster.Close()
+    End Sub
+
+    Private Function Werte() As String()
+        Return fenster.TextBox_Values.Lines
+    End Function
+
+    <Fact>
+    Public Sub Search_port_finds_the_controller_and_not_the_modem()
+        Using modem As New Geraet("COM2", "--modem"), regler As New Geraet("COM3")
+            fenster.TextBox_Comport.Text = ""
+            fenster.Button_Search.PerformClick()
+            Assert.Equal("COM3", fenster.TextBox_Comport.Text)
+        End Using
+    End Sub
+
+    <Theory>
+    <InlineData(False, "load: 16 Ah/day", "type: 20 A")>
+    <InlineData(True, "load current: 0", "type: 40 A")>
+    Public Sub Read_over_the_cable_shows_the_controllers_values(ByVal alt As Boolean, ByVal last As String, ByVal typ As String)
+        Using regler As New Geraet("COM3", If(alt, "--old", ""))
+            fenster.Button_Read.PerformClick()
+            Assert.Contains("serial number: 42 - 32 - 5", Werte())
+            Assert.Contains("version: 21", Werte())
+            Assert.Contains(typ, Werte())
+            Assert.Contains("SOC: 65 %", Werte())
+            Assert.Contains("battery voltage: " & 12.9 & " V", Werte())
+            Assert.Contains(last, Werte())
+            Assert.Contains("days logged: 10", Werte())
+            ' 10 days logged: day 1 is the logger's day block 3, raw 22 Ah units of a 20 A type.
+            If Not alt Then Assert.Equal(CInt(22 * 20 * 4 / 60), final_value_day_1.A_Hin_f)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Send_settings_reach_the_controller_and_show_on_the_next_read()
+        Using regler As New Geraet("COM3")
+            fenster.Button_Read.PerformClick()
+            Dim auswahl() As String = {"set: Low voltage disconnect 11,5V", "LEAD ACID battery", "menue locked", "buzzer off", "load off", "nightlevel 1", "DUSKTODAWN", "eveninghours 7", "morninghours 10", "clear_datalogger"}
+            For slot = 0 To 9
+                fenster.Setting_Boxes(slot).Text = auswahl(slot)
+            Next
+            fenster.Button_Send.PerformClick()
+            Assert.Contains("frame %cxPHOH04", regler.Ausgabe())
+            For slot = 0 To 9
+                fenster.Setting_Boxes(slot).SelectedIndex = 0
+            Next
+            fenster.Button_Read.PerformClick()
+            Assert.Contains("menuestate: Tiefentladung fest 11,5, LEAD ACID BATTERY, BUZZEROFF, NIGHTON, NIGHTSPEC_OFF, DUSK2DAWN On", Werte())
+            Assert.Contains("menuestate2: normal uart output, menue locked", Werte())
+            Assert.Contains("load output: LOADOFF, DAY", Werte())
+            Assert.Contains("nightlevel: threshold 1,0/2,0V", Werte())
+            Assert.Contains("eveninghours: 7, morninghours: 10", Werte())
+            Assert.Contains("days logged: 0", Werte())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Serial_1_464_1_sends_the_N_O_Q_sequence()
+        Using regler As New Geraet("COM3", "--serial", "00,01,07,40,01")
+            fenster.Button_Read.PerformClick()
+            Assert.Equal({"frame %cxPHONAA", "frame %cxPHOO55", "frame %cxPHOQF760", "frame %cxPHONAA", "frame %cxPHOO55", "frame %cxPHOQF83C", "frame %cxPHONAA", "frame %cxPHOO55", "frame %cxPHOQF948"}, regler.Ausgabe().Skip(1).Take(9))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Modem_setup_dial_read_send_and_hang_up()
+        Using modem As New Geraet("COM4", "--modem")
+            fenster.TextBox_Comport.Text = "COM4"
+            fenster.ComboBox_Connection.Text = "MODEM"
+            fenster.Button_ModemSetup.PerformClick()
+            Assert.Contains("OK", fenster.TextBox_Values.Text)
+            fenster.TextBox_Phone.Text = "0171 234"
+            fenster.Button_Dial.PerformClick()
+            Assert.Contains("CONNECT 9600", fenster.TextBox_Values.Text)
+            fenster.Button_Read.PerformClick()
+            Assert.Contains("version: 21", Werte())
+            fenster.Setting_Boxes(7).Text = "eveninghours 6"
+            fenster.Button_Send.PerformClick()
+            fenster.Setting_Boxes(7).SelectedIndex = 0
+            fenster.Button_Read.PerformClick()
+            Assert.Contains("eveninghours: 6, morninghours: 2", Werte())
+            fenster.Button_HangUp.PerformClick()
+            Assert.Equal({"modem ATE1", "modem AT&F", "modem AT+CSNS=4", "modem AT&W", "modem AT^SMSO", "modem ATD0171234", "modem ATH0"}, modem.Ausgabe().Where(Function(z) z.StartsWith("modem")))
+        End Using
+    End Sub
+
+End Class
