@@ -29,8 +29,8 @@ Public Class Hauptfenster
         For slot = 0 To 9
             Dim beschriftung As New Label()
             beschriftung.Text = namen(slot)
-            beschriftung.Location = New Point(8, 22 + 28 * slot)
-            beschriftung.Size = New Size(120, 20)
+            beschriftung.Location = New Point(8, 19 + 28 * slot)
+            beschriftung.Size = New Size(120, 27)
             Setting_Boxes(slot) = New ComboBox()
             Setting_Boxes(slot).Name = "ComboBox_Setting_" & slot
             Setting_Boxes(slot).DropDownStyle = ComboBoxStyle.DropDownList
@@ -153,11 +153,10 @@ Public Class Hauptfenster
         Dim gesendet As String = ""
         Dim fehler As String = ""
         Dim antwort As String = ""
-        Dim anzahl As Integer
         function_Comport_open(TextBox_Comport.Text)
         function_dial(ziffern.ToArray(), gesendet, fehler)
-        function_wait_for_connection_modem(antwort, anzahl)
-        TextBox_Values.Text = gesendet & vbCrLf & fehler & vbCrLf & antwort.Substring(0, Math.Min(anzahl, antwort.Length))
+        function_wait_for_connection_modem(antwort, 0)
+        TextBox_Values.Text = gesendet & vbCrLf & fehler & vbCrLf & antwort
     End Sub
 
     Private Sub Button_HangUp_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button_HangUp.Click

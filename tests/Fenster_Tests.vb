@@ -1,13 +1,12 @@
 Imports cx_standin
 
 ''' <summary>
-''' The jobs that need no device: the settings' bit edits, no controller, Print, Save and Version,
-''' each through the main window where the program joins it.
+''' Each test works a new main window, shown as a user sees it.
 ''' </summary>
-Public Class Fenster_Tests
+Public MustInherit Class Mit_Hauptfenster
     Implements IDisposable
 
-    Private ReadOnly fenster As New Hauptfenster()
+    Protected ReadOnly fenster As New Hauptfenster()
 
     Public Sub New()
         fenster.Show()
@@ -16,6 +15,14 @@ Public Class Fenster_Tests
     Public Sub Dispose() Implements IDisposable.Dispose
         fenster.Close()
     End Sub
+End Class
+
+''' <summary>
+''' The jobs that need no device: the settings' bit edits, no controller, Print, Save and Version,
+''' each through the main window where the program joins it.
+''' </summary>
+Public Class Fenster_Tests
+    Inherits Mit_Hauptfenster
 
     ''' <summary>
     ''' Puts the controller's replies where the read functions leave them and loads them with

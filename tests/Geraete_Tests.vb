@@ -53,21 +53,26 @@ End Class
 ''' stand-ins of a CX controller and a GSM modem.
 ''' </summary>
 Public Class Geraete_Tests
-    Implements IDisposable
-
-    Private ReadOnly fenster As New Hauptfenster()
-
-    Public Sub New()
-        fenster.Show()
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        fenster.Close()
-    End Sub
+    Inherits Mit_Hauptfenster
 
     Private Function Werte() As String()
         Return fenster.TextBox_Values.Lines
     End Function
+
+    ''' <summary>
+    ''' Picks each setting in the drop-down that offers it, sends, and reads with every drop-down
+    ''' empty again.
+    ''' </summary>
+    Private Sub Senden_und_lesen(ByVal ParamArray einstellungen() As String)
+        For Each einstellung In einstellungen
+            fenster.Setting_Boxes.First(Function(box) box.Items.Contains(einstellung)).Text = einstellung
+        Next
+        fenster.Button_Send.PerformClick()
+        For Each box In fenster.Setting_Boxes
+            box.SelectedIndex = 0
+        Next
+        fenster.Button_Read.PerformClick()
+    End Sub
 
     <Fact>
     Public Sub Search_port_finds_the_controller_and_not_the_modem()
@@ -100,22 +105,16 @@ Public Class Geraete_Tests
     Public Sub Send_settings_reach_the_controller_and_show_on_the_next_read()
         Using regler As New Geraet("COM3")
             fenster.Button_Read.PerformClick()
-            Dim auswahl() As String = {"set: Low voltage disconnect 11,5V", "LEAD ACID battery", "menue locked", "buzzer off", "load off", "nightlevel 1", "DUSKTODAWN", "eveninghours 7", "morninghours 10", "clear_datalogger"}
-            For slot = 0 To 9
-                fenster.Setting_Boxes(slot).Text = auswahl(slot)
-            Next
-            fenster.Button_Send.PerformClick()
+            Senden_und_lesen("set: Low voltage disconnect 11,5V", "LEAD ACID battery", "menue locked", "buzzer off", "load off", "nightlevel 1", "DUSKTODAWN", "eveninghours 7", "morninghours 10", "clear_datalogger")
             Assert.Contains("frame %cxPHOH04", regler.Ausgabe())
-            For slot = 0 To 9
-                fenster.Setting_Boxes(slot).SelectedIndex = 0
-            Next
-            fenster.Button_Read.PerformClick()
             Assert.Contains("menuestate: Tiefentladung fest 11,5, LEAD ACID BATTERY, BUZZEROFF, NIGHTON, NIGHTSPEC_OFF, DUSK2DAWN On", Werte())
             Assert.Contains("menuestate2: normal uart output, menue locked", Werte())
             Assert.Contains("load output: LOADOFF, DAY", Werte())
             Assert.Contains("nightlevel: threshold 1,0/2,0V", Werte())
             Assert.Contains("eveninghours: 7, morninghours: 10", Werte())
             Assert.Contains("days logged: 0", Werte())
+            Senden_und_lesen("load on")
+            Assert.Contains("load output: LOADON, DAY", Werte())
         End Using
     End Sub
 
@@ -139,10 +138,7 @@ Public Class Geraete_Tests
             Assert.Contains("CONNECT 9600", fenster.TextBox_Values.Text)
             fenster.Button_Read.PerformClick()
             Assert.Contains("version: 21", Werte())
-            fenster.Setting_Boxes(7).Text = "eveninghours 6"
-            fenster.Button_Send.PerformClick()
-            fenster.Setting_Boxes(7).SelectedIndex = 0
-            fenster.Button_Read.PerformClick()
+            Senden_und_lesen("eveninghours 6")
             Assert.Contains("eveninghours: 6, morninghours: 2", Werte())
             fenster.Button_HangUp.PerformClick()
             Assert.Equal({"modem ATE1", "modem AT&F", "modem AT+CSNS=4", "modem AT&W", "modem AT^SMSO", "modem ATD0171234", "modem ATH0"}, modem.Ausgabe().Where(Function(z) z.StartsWith("modem")))
