@@ -176,8 +176,9 @@ Public Class Hauptfenster
     End Sub
 
     Private Sub Button_Save_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button_Save.Click
-        Controller_monitoring_Daten_abspeichern(actual_path.function_actual_path(), TextBox_Filename.Text, final_value_data)
-        TextBox_Values.Text = "Saved to " & IO.Path.Combine(actual_path.function_actual_path(), TextBox_Filename.Text & ".csv")
+        Dim ordner As String = actual_path.function_actual_path()
+        Controller_monitoring_Daten_abspeichern(ordner, TextBox_Filename.Text, final_value_data)
+        TextBox_Values.Text = "Saved to " & IO.Path.Combine(ordner, TextBox_Filename.Text & ".csv")
     End Sub
 
     Private Sub Button_Version_Click(ByVal sender As Object, ByVal e As EventArgs) Handles Button_Version.Click

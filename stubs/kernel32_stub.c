@@ -88,10 +88,6 @@ intptr_t CreateFile(const char *name, int access, int share, void *security, int
     port_count++;
     return fd;
 }
-intptr_t CreateFileA(const char *n, int a, int s, void *p, int d, int f, void *t)
-{
-    return CreateFile(n, a, s, p, d, f, t);
-}
 
 int CloseHandle(intptr_t handle)
 {

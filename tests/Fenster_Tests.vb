@@ -31,7 +31,7 @@ Public Class Fenster_Tests
     Private Function Laden(ByVal regler As CX_Regler) As Integer
         Dim mistake As Integer
         Structures.dataloggervalues_area = regler.Datenlogger_Antwort()
-        Structures.uartvalues_area = regler.Uart_Antwort().Concat(New Byte(15) {}).ToArray()
+        Structures.uartvalues_area = regler.Uart_Antwort()
         Structures.neuer_Regler = Not regler.alte_Generation
         maincall(fenster.setting_array(), "", "data_loading_without_reading", "", mistake)
         Return mistake
