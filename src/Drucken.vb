@@ -231,6 +231,7 @@ Module Drucken
         ' infers the fourth corner. The logo is stretched to this 300 by 50 box whatever its own
         ' pixel size or aspect ratio.
         bb.DrawImage(logo_printed, Punkte)
+        logo_printed.Dispose()
 
         ''''''''''''''''''''' 1.tages tabele
 
@@ -631,7 +632,10 @@ Module Drucken
         bb.DrawString(CStr(final_value_month_11.Imaxload_f), fnt, Brushes.Black, print_position_x_month + print_position_x_month_11, print_position_y_month + 140)
         bb.DrawString(CStr(final_value_month_12.Imaxload_f), fnt, Brushes.Black, print_position_x_month + print_position_x_month_12, print_position_y_month + 140)
 
-
+        gesamt_ausdruck_pen.Dispose()
+        buffer_pen.Dispose()
+        myBrush.Dispose()
+        text_format.Dispose()
     End Function
 
     ''' <summary>

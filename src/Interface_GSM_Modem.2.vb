@@ -182,11 +182,13 @@ Partial Module interface_GSM_Modem
     Public Function function_bytes_in_Queue(ByRef number_bytes_in_Queue As String)
         Dim unsigned As Int32
         Dim bytes_in_Queue_unsigned As Int32
-        ' The byte count comes back through the ByRef argument, and the call's return value is
+        Dim comstat(2) As Int32
+        ' The byte count is the second field of the port's COMSTAT, and the call's return value is
         ' kept separately.
-        unsigned = GetQueueStatus(handlenumber, bytes_in_Queue_unsigned)
+        unsigned = ClearCommError(handlenumber, 0, comstat)
+        bytes_in_Queue_unsigned = comstat(1)
         ' The report holds two numbers: the byte count, then the raw return value of
-        ' GetQueueStatus.
+        ' ClearCommError.
         number_bytes_in_Queue = "Bytes in Queue: " & CType(bytes_in_Queue_unsigned, String) & "  Mistakenumber: " & CType(unsigned, String)
     End Function
     '------------------------- Function Receive a frame from RFID-Reader  Uart ------------------

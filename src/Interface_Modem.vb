@@ -18,7 +18,7 @@ Module Interface_Modem
 
     Declare Auto Function WriteFile Lib "kernel32.dll" (ByVal hFile As IntPtr, ByVal lpBuffer As Byte(), ByVal nNumberOfBytesToWrite As Int32, ByRef lpNumberOfBytesWritten As Int32, ByVal lpOverlapped As IntPtr) As Boolean
 
-    Declare Auto Function ReadFile Lib "kernel32.dll" (ByVal hFile As IntPtr, ByVal lpBuffer As Byte(), ByVal nNumberOfBytesToRead As Int32, ByRef lpNumberOfBytesRead As Int32, ByVal lpOverlapped As Structures.OVERLAPPED) As Boolean
+    Declare Auto Function ReadFile Lib "kernel32.dll" (ByVal hFile As IntPtr, ByVal lpBuffer As Byte(), ByVal nNumberOfBytesToRead As Int32, ByRef lpNumberOfBytesRead As Int32, ByRef lpOverlapped As Structures.OVERLAPPED) As Boolean
 
     Declare Auto Function CloseHandle Lib "kernel32.dll" (ByVal hObject As IntPtr) As Boolean
 
@@ -51,7 +51,7 @@ Module Interface_Modem
     ''' reads.
     ''' </summary>
     Public Function Modem_communicaton(ByVal comportname As String, ByVal sendstring As String, ByRef Antwortstring As String, ByRef mistake As Integer) As Integer
-        ' mistake is only ever set to 0 here.
+        ' mistake becomes 1 when the port cannot be opened or set up, and stays 0 otherwise.
         mistake = 0
         Dim asciizeichen As Integer
 
@@ -111,8 +111,12 @@ Module Interface_Modem
         dcb_setting.EvtChar = 0
         dcb_setting.wReserved1 = 0
         ' The DCB is built from scratch rather than read with GetCommState, so every field here
-        ' replaces the driver's current setting.
-        SetCommState(Structures.handlenumber_modem, dcb_setting)
+        ' replaces the driver's current setting. It fails on the invalid handle CreateFile gives
+        ' for an absent or busy port, and when the port refuses the settings.
+        If Not SetCommState(Structures.handlenumber_modem, dcb_setting) Then
+            mistake = 1
+            Exit Function
+        End If
 
         Dim cmsettings As Structures.COMMTIMEOUTS
         cmsettings.ReadIntervalTimeout = 0
@@ -120,6 +124,7 @@ Module Interface_Modem
         cmsettings.ReadTotalTimeoutConstant = 1000
         cmsettings.WriteTotalTimeoutMultiplier = 0
         cmsettings.WriteTotalTimeoutConstant = 0
+        SetCommTimeouts(Structures.handlenumber_modem, cmsettings)
         Dim x As Structures.OVERLAPPED
         x.Internal = 0
         x.InternalHigh = 0
@@ -129,10 +134,11 @@ Module Interface_Modem
         Dim Laengestring As Integer = sendstring.Length
         i = 0
         ' The ASCII codes 65, 84, 68 send "ATD", so sendstring should hold only the number and
-        ' dial modifiers, not the AT prefix.
-        TransmitCommChar(Structures.handlenumber_modem, 65)
-        TransmitCommChar(Structures.handlenumber_modem, 84)
-        TransmitCommChar(Structures.handlenumber_modem, 68)
+        ' dial modifiers, not the AT prefix. Each byte goes out with WriteFile, which waits until
+        ' the port has taken it; TransmitCommChar fails while the byte before is still unsent.
+        WriteFile(Structures.handlenumber_modem, {65}, 1, 0, IntPtr.Zero)
+        WriteFile(Structures.handlenumber_modem, {84}, 1, 0, IntPtr.Zero)
+        WriteFile(Structures.handlenumber_modem, {68}, 1, 0, IntPtr.Zero)
 
         ' An empty sendstring sends only "ATD" followed by the carriage return.
         While i <> Laengestring
@@ -140,7 +146,7 @@ Module Interface_Modem
             ' to the Byte parameter sends 0.
             asciizeichen = String_ascii_wandler(sendstring.Chars(i))
 
-            TransmitCommChar(Structures.handlenumber_modem, asciizeichen)
+            WriteFile(Structures.handlenumber_modem, {asciizeichen}, 1, 0, IntPtr.Zero)
 
             System.Diagnostics.Debug.WriteLine("n= " & i & " Asciizeichen: " & asciizeichen)
 
@@ -148,7 +154,7 @@ Module Interface_Modem
         End While
         ' The carriage return ends the AT command line, and the modem starts dialing only after it
         ' arrives.
-        TransmitCommChar(Structures.handlenumber_modem, 13)
+        WriteFile(Structures.handlenumber_modem, {13}, 1, 0, IntPtr.Zero)
 
         Dim Antwortbuffer(200) As Byte
         ' This filler must be at least 87 bytes long, because the ReadFile below asks for 87 bytes
@@ -156,8 +162,8 @@ Module Interface_Modem
         Antwortbuffer = Erstbuffer.GetBytes("aaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaa")
 
 
-        ' The read returns when 87 bytes have arrived or when the driver's current timeouts end
-        ' it. The bytes-read count is discarded, so stale filler bytes cannot be told apart from
+        ' The read returns when 87 bytes have arrived or after the 1000 ms set above. The
+        ' bytes-read count is discarded, so stale filler bytes cannot be told apart from
         ' received ones.
         ReadFile(Structures.handlenumber_modem, Antwortbuffer, 87, 0, x)
         System.Diagnostics.Debug.WriteLine("  ")

@@ -15,7 +15,7 @@ Module Interface_command
     Declare Auto Function GetCommTimeouts Lib "kernel32.dll" (ByVal hFile As IntPtr, ByRef lpCommTimeouts As Structures.COMMTIMEOUTS) As Boolean
     Declare Auto Function SetCommTimeouts Lib "kernel32.dll" (ByVal hFile As IntPtr, ByRef lpCommTimeouts As Structures.COMMTIMEOUTS) As Boolean
     Declare Auto Function WriteFile Lib "kernel32.dll" (ByVal hFile As IntPtr, ByVal lpBuffer As Byte(), ByVal nNumberOfBytesToWrite As Integer, ByRef lpNumberOfBytesWritten As Integer, ByVal lpOverlapped As IntPtr) As Boolean
-    Declare Auto Function ReadFile Lib "kernel32.dll" (ByVal hFile As IntPtr, ByVal lpBuffer As Byte(), ByVal nNumberOfBytesToRead As Integer, ByRef lpNumberOfBytesRead As Integer, ByVal lpOverlapped As Structures.OVERLAPPED) As Boolean
+    Declare Auto Function ReadFile Lib "kernel32.dll" (ByVal hFile As IntPtr, ByVal lpBuffer As Byte(), ByVal nNumberOfBytesToRead As Integer, ByRef lpNumberOfBytesRead As Integer, ByRef lpOverlapped As Structures.OVERLAPPED) As Boolean
     Declare Auto Function CloseHandle Lib "kernel32.dll" (ByVal hObject As IntPtr) As Boolean
     Declare Ansi Function TransmitCommChar Lib "kernel32.dll" _
         (ByVal nCid As IntPtr, ByVal kuk As Byte) As Integer
@@ -309,14 +309,16 @@ Module Interface_command
 
 
         Catch
+            mistake = 1
             Exit Function
         End Try
 
         ' If Open fails, for example because another handle holds the port, the function ends
-        ' without sending anything.
+        ' without sending anything and mistake is 1.
         Try
             Serial_Comport.Open()
         Catch
+            mistake = 1
             Exit Function
         End Try
 
@@ -332,7 +334,8 @@ Module Interface_command
 
             Catch
 
-                Exit Function
+                mistake = 1
+                GoTo break
             End Try
 
             timer = Now.Ticks
@@ -376,8 +379,8 @@ Module Interface_command
         Next
 
 
-' Reached either after all nine echoes match or at the first mismatch or failed read. The port is
-' closed in both cases.
+' Reached after all nine echoes match, or at the first failed write, mismatch or failed read. The
+' port is closed in every case.
 break:
         Try
             Serial_Comport.Close()
@@ -389,7 +392,8 @@ break:
 
     ''' <summary>
     ''' Opens comportname through the Win32 API and sends a fixed polling sequence of three rounds,
-    ''' reading one echo byte after every byte sent. The handle is closed at the end.
+    ''' reading one echo byte after every byte sent. The handle is closed at the end. Returns 1,
+    ''' sending nothing, when the port cannot be opened, else 0.
     ''' </summary>
     Function command_cx_fettproz_pf_tf(ByVal comportname As String) As Integer
 
@@ -457,6 +461,7 @@ break:
         ' Serial_Comport or another program holds the port. Ports above COM9 need the \\.\ prefix
         ' in comportname.
         comhandel = CreateFile(comportname, &HC0000000, 0, IntPtr.Zero, 3, &H80, IntPtr.Zero)
+        If comhandel = New IntPtr(-1) Then Return 1
 
         ''''' configure Port ''''''
         dcbSerialParams.DCBlength = 28
@@ -489,7 +494,7 @@ break:
         commTimeouts.ReadTotalTimeoutConstant = 1000
         commTimeouts.WriteTotalTimeoutMultiplier = 0
         commTimeouts.WriteTotalTimeoutConstant = 0
-
+        SetCommTimeouts(comhandel, commTimeouts)
 
         osRead.Internal = 0
         ' ReadFile here is given a zeroed OVERLAPPED with no event handle.

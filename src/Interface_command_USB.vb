@@ -10,7 +10,7 @@ Module Interface_command_USB
     ''' Flags takes FT_OPEN_BY_SERIAL_NUMBER or FT_OPEN_BY_DESCRIPTION. pHandle receives the handle
     ''' that later calls use.
     ''' </summary>
-    Declare Function FT_OpenEx Lib "setup_files\FTD2XX.DLL" Alias "FT_OpenEx" (ByVal pArg1() As Byte, ByVal Flags As Integer, ByRef pHandle As IntPtr) As Int64
+    Declare Function FT_OpenEx Lib "setup_files\FTD2XX.DLL" Alias "FT_OpenEx" (ByVal pArg1() As Byte, ByVal Flags As Integer, ByRef pHandle As IntPtr) As Integer
     Private Declare Function FT_Open Lib "setup_files\FTD2XX.DLL" Alias "FT_Open" (ByVal intDeviceNumber As Short, ByRef i32Handle As IntPtr) As Integer
     ''' <summary>
     ''' Each handle from FT_Open or FT_OpenEx should be closed here once.

@@ -5,9 +5,9 @@ Public Declare Auto Function CreateFile Lib "kernel32.dll" (ByVal lpFileName As 
     ''' <summary>
     ''' FT_Open fills Handle; pass that same value to FT_Close.
     ''' </summary>
-    Public Declare Auto Function FT_Open Lib "D:\FTD2XX.DLL" (ByVal number_of_open_deveices As Integer, ByRef Handle As Long) As Long
+    Public Declare Auto Function FT_Open Lib "D:\FTD2XX.DLL" (ByVal number_of_open_deveices As Integer, ByRef Handle As IntPtr) As Integer
 
-    Public Declare Auto Function FT_Close Lib "D:\FTD2XX.DLL" (ByVal Handle_close As Long) As Long
+    Public Declare Auto Function FT_Close Lib "D:\FTD2XX.DLL" (ByVal Handle_close As IntPtr) As Integer
 
 
 

@@ -31,7 +31,7 @@ Module automatische_Comportsuche
     Declare Auto Function GetCommTimeouts Lib "kernel32.dll" (ByVal hFile As IntPtr, ByRef lpCommTimeouts As Structures.COMMTIMEOUTS) As Boolean
     Declare Auto Function SetCommTimeouts Lib "kernel32.dll" (ByVal hFile As IntPtr, ByRef lpCommTimeouts As Structures.COMMTIMEOUTS) As Boolean
     Declare Auto Function WriteFile Lib "kernel32.dll" (ByVal hFile As IntPtr, ByVal lpBuffer() As Byte, ByVal nNumberOfBytesToWrite As Integer, ByRef lpNumberOfBytesWritten As Integer, ByVal lpOverlapped As IntPtr) As Boolean
-    Declare Auto Function ReadFile Lib "kernel32.dll" (ByVal hFile As IntPtr, ByVal lpBuffer() As Byte, ByVal nNumberOfBytesToRead As Integer, ByRef lpNumberOfBytesRead As Integer, ByVal lpOverlapped As Structures.OVERLAPPED) As Boolean
+    Declare Auto Function ReadFile Lib "kernel32.dll" (ByVal hFile As IntPtr, ByVal lpBuffer() As Byte, ByVal nNumberOfBytesToRead As Integer, ByRef lpNumberOfBytesRead As Integer, ByRef lpOverlapped As Structures.OVERLAPPED) As Boolean
     Declare Auto Function CloseHandle Lib "kernel32.dll" (ByVal hObject As IntPtr) As Boolean
     ''' <summary>
     ''' TransmitCommChar sends one byte ahead of any pending output. Each device request below is a
@@ -77,7 +77,8 @@ Module automatische_Comportsuche
 
         For port_nummer = 1 To 20 Step 1
 
-            Dim Handle As IntPtr
+            ' Reset on every pass, so a port that is not tried closes no handle of an earlier one.
+            Dim Handle As IntPtr = IntPtr.Zero
             Dim DCB As Structures.DCB
             Dim Port As String
 

@@ -6,7 +6,7 @@ Module gerundet
     ''' </summary>
     Function function_runden(ByVal wert As Double, ByRef wert_gerundet As Double, ByVal dezimalstellen As Integer)
 
-        Dim wert_ganzzahl As Integer
+        Dim wert_ganzzahl As Long
 
 
         If dezimalstellen = 0 Then

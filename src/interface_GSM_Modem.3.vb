@@ -12,8 +12,8 @@ Partial Module interface_GSM_Modem
     Public Function function_dataloggerwerte(ByRef datalogger_string As String)
 
         Dim ascii As New System.Text.ASCIIEncoding
-        ' The receive buffer is prefilled with a known byte before every read, so a short or
-        ' silent reply leaves recognisable filler instead of bytes left over from an earlier call.
+        ' The receive buffer is refilled before every read, so a short or silent reply cannot
+        ' leave bytes over from an earlier call.
         ' Code page 1252 is a single-byte encoding, so each character of the fill string becomes
         ' exactly one byte. The array length is therefore the character count of the fill string.
         ' The appending loop below reads indices 0 through 770, so dataloggervalues_area must hold
@@ -96,13 +96,15 @@ Partial Module interface_GSM_Modem
         ' The request is sent only after the port state and timeouts have been applied.
         TransmitCommChar(handlenumber, 33) '! Zeichen 33
         ' ReadFile returns once 770 bytes have arrived or the 5000 ms total timeout set above runs
-        ' out, whichever comes first. On a timeout it returns with fewer bytes, and nothing after
-        ' this call checks how many arrived. Positions the read did not reach still hold the fill
-        ' byte written at the top of the function, and those fill bytes are appended to the
-        ' caller's string like real data. At 9600 baud with 8 data bits, no parity and one stop
+        ' out, whichever comes first. On a timeout it returns with fewer bytes, and a failed read
+        ' with none. Every position past the bytes read, index 770 included, is then cleared to 0,
+        ' which Ascii_string_converter turns into no text, so only received bytes reach the
+        ' caller's string. At 9600 baud with 8 data bits, no parity and one stop
         ' bit, each byte takes 10 bit times, so about 960 bytes arrive per second. A full 770-byte
         ' block then takes about 0.8 s, well inside the 5 s limit.
-        ReadFile(handlenumber, dataloggervalues_area, 770, 0, overlapped1)
+        Dim gelesen As Integer
+        ReadFile(handlenumber, dataloggervalues_area, 770, gelesen, overlapped1)
+        Array.Clear(dataloggervalues_area, gelesen, dataloggervalues_area.Length - gelesen)
 
         ' Debug.WriteLine only produces output in builds with DEBUG defined. None of these trace
         ' lines affect the data handed back to the caller.

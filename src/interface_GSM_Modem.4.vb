@@ -47,6 +47,8 @@ Partial Module interface_GSM_Modem
         DCB.wReserved1 = 0
         'now again setting DCB settings
         Dim writeDCB As Boolean = SetCommState(handlenumber, DCB)
+        ' Fails when handlenumber holds no open port; every send and echo wait below would fail too.
+        If Not writeDCB Then mistake = 1
         ' With ReadIntervalTimeout and ReadTotalTimeoutMultiplier at 0, a read's limit is the
         ' constant alone: 5000 ms per ReadFile call, however many bytes are requested. This one
         ' value sets how long every echo wait and every single read in the load branches can take.
@@ -59,11 +61,12 @@ Partial Module interface_GSM_Modem
         SetCommTimeouts(handlenumber, TimeOuts)
         'end of serial port open communication programming
         Dim k As Integer = 0
+        Dim sendungen As Integer = 0
         Dim print As String = 0
         ' Each buffer has an upper bound of 1, so it holds two bytes, and every read fills only
-        ' element 0. The buffers are never cleared between characters or restarts. After a read
-        ' that returns nothing, element 0 still holds its earlier content: 0 on the first pass, or
-        ' the byte stored on an earlier pass.
+        ' element 0. The buffers are not cleared between characters; only the hours branches
+        ' clear them when they start or restart. After a read that returns nothing, element 0
+        ' still holds its earlier content: 0 on a first pass, or the byte stored before.
         Dim b_0(1), c_0(1), x_0(1), p_0(1), h_0(1), y_0(1), s_0(1), z_0(1), v_0(1), k_0(1) As Byte
         k = 0
         '################### begin code ##################################
@@ -596,9 +599,13 @@ Partial Module interface_GSM_Modem
         ElseIf command_to_send = "eveninghours" Then 'Status of LCD Dispaly(call cregister and check answer)
 ' Restart point for eveninghours. An echo of "?" after any character jumps back here and resends
 ' the whole sequence from "%". nBytes and k are already 0 at every jump, so each restart begins
-' with fresh waits. Nothing counts the restarts: while the device keeps answering "?", the
-' sequence keeps being resent.
+' with fresh waits, and the echo buffers are cleared, so a "?" left in one cannot restart the
+' sequence again after a read that times out. While the device keeps answering "?", the sequence
+' is sent at most four times; then mistake is 2 and the function returns 2.
 retransmit_evening:
+            ReDim b_0(1), c_0(1), x_0(1), p_0(1), h_0(1), y_0(1), s_0(1), z_0(1), v_0(1)
+            sendungen += 1
+            If sendungen > 4 Then mistake = 2 : Return 2
             TransmitCommChar(handlenumber, Asc("%"))
             Do Until nBytes > 0 Or k = 30
                 ReadFile(handlenumber, b_0, 1, nBytes, osread)
@@ -808,6 +815,9 @@ retransmit_evening:
 ' morninghours uses the same sequence and the same "?" restart rule as eveninghours, with "J" in
 ' place of "I". This is the only difference between the two.
 retransmit_morning:
+            ReDim b_0(1), c_0(1), x_0(1), p_0(1), h_0(1), y_0(1), s_0(1), z_0(1), v_0(1)
+            sendungen += 1
+            If sendungen > 4 Then mistake = 2 : Return 2
             TransmitCommChar(handlenumber, Asc("%"))
             Do Until nBytes > 0 Or k = 30
                 ReadFile(handlenumber, b_0, 1, nBytes, osread)

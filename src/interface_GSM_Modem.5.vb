@@ -82,10 +82,11 @@ Partial Module interface_GSM_Modem
         total_num_held_bytes = hallo_kitten.GetBytes("aa")
 
         ' The three '+' go out back to back with no CR, so the modem sees the bare escape sequence
-        ' that switches it from data to command mode.
-        TransmitCommChar(handlenumber, Asc("+"))
-        TransmitCommChar(handlenumber, Asc("+"))
-        TransmitCommChar(handlenumber, Asc("+"))
+        ' that switches it from data to command mode. WriteFile waits until the port has taken
+        ' each one; TransmitCommChar fails while the byte before is still unsent.
+        WriteFile(handlenumber, {Asc("+")}, 1, 0, IntPtr.Zero)
+        WriteFile(handlenumber, {Asc("+")}, 1, 0, IntPtr.Zero)
+        WriteFile(handlenumber, {Asc("+")}, 1, 0, IntPtr.Zero)
 
 
         ' This is a synchronous read of 2 bytes. If fewer arrive within the timeout, the untouched

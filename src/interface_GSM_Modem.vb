@@ -60,7 +60,7 @@ Partial Module interface_GSM_Modem
 
 
     Public Declare Auto Function ReadFile Lib "kernel32.dll" Alias "ReadFile" (ByVal hFile As IntPtr, ByVal lpBuffer() As Byte, ByVal nNumberOfBytesToRead As Integer, _
-           ByRef lpNumberOfBytesRead As Integer, ByVal lpOverlapped As OVERLAPPED) As Boolean
+           ByRef lpNumberOfBytesRead As Integer, ByRef lpOverlapped As OVERLAPPED) As Boolean
 
 
     Public Declare Auto Function CloseHandle Lib "kernel32.dll" Alias "CloseHandle" (ByVal hObject As IntPtr) As Boolean
@@ -72,7 +72,11 @@ Partial Module interface_GSM_Modem
     ''' </summary>
     Public Declare Function TransmitCommChar Lib "kernel32.dll" (ByVal nCid As IntPtr, ByVal kuk As Byte) As Integer
 
-    Public Declare Function GetQueueStatus Lib "user32" (ByVal i32Handle As IntPtr, ByRef lngRXBytes As Integer) As Integer
+    ''' <summary>
+    ''' lpStat receives the port's COMSTAT: its flags, the bytes waiting in the input queue and the
+    ''' bytes waiting in the output queue. Returns nonzero on success.
+    ''' </summary>
+    Public Declare Function ClearCommError Lib "kernel32.dll" (ByVal hFile As IntPtr, ByRef lpErrors As Integer, ByVal lpStat() As Integer) As Integer
 
 #End Region
 
@@ -300,12 +304,14 @@ Partial Module interface_GSM_Modem
 
         ' Anweisung zum Starten der Echo-Ausgabe
         ' der GSM- (Siemens) Module
+        ' Each byte goes out with WriteFile, which waits until the port has taken it;
+        ' TransmitCommChar fails while the byte before is still unsent.
 
-        TransmitCommChar(handlenumber, &H41)                'A
-        TransmitCommChar(handlenumber, &H54)                'T                
-        TransmitCommChar(handlenumber, &H45)                'E              
-        TransmitCommChar(handlenumber, &H31)                '1       
-        TransmitCommChar(handlenumber, &HD)                 ' 13         Bestätigung des Empfangs nötig
+        WriteFile(handlenumber, {&H41}, 1, 0, IntPtr.Zero)                'A
+        WriteFile(handlenumber, {&H54}, 1, 0, IntPtr.Zero)                'T                
+        WriteFile(handlenumber, {&H45}, 1, 0, IntPtr.Zero)                'E              
+        WriteFile(handlenumber, {&H31}, 1, 0, IntPtr.Zero)                '1       
+        WriteFile(handlenumber, {&HD}, 1, 0, IntPtr.Zero)                 ' 13         Bestätigung des Empfangs nötig
         ' Each first read asks for the command length plus two: 5 bytes sent here, 7 read. The
         ' same rule gives 7, 12, 7 and 10 for the following commands. If fewer bytes arrive, the
         ' read waits the full 5 s, and the positions past iCount keep bytes from an earlier read
@@ -339,11 +345,11 @@ Partial Module interface_GSM_Modem
         ' *******************************************************************************
         iCount = 0
 
-        TransmitCommChar(handlenumber, &H41)
-        TransmitCommChar(handlenumber, &H54)
-        TransmitCommChar(handlenumber, &H26)
-        TransmitCommChar(handlenumber, &H46)
-        TransmitCommChar(handlenumber, &HD)
+        WriteFile(handlenumber, {&H41}, 1, 0, IntPtr.Zero)
+        WriteFile(handlenumber, {&H54}, 1, 0, IntPtr.Zero)
+        WriteFile(handlenumber, {&H26}, 1, 0, IntPtr.Zero)
+        WriteFile(handlenumber, {&H46}, 1, 0, IntPtr.Zero)
+        WriteFile(handlenumber, {&HD}, 1, 0, IntPtr.Zero)
         ReadFile(handlenumber, buffer, 7, iCount, Comport_OverlappedIO)
         modem_setting_echo_text = modem_setting_echo_text & "Bytes: " & iCount & " "
         modem_setting_echo_text = modem_setting_echo_text & Ascii_string_converter(buffer(0))
@@ -365,16 +371,16 @@ Partial Module interface_GSM_Modem
         modem_setting_echo_text = modem_setting_echo_text & vbLf
         iCount = 0
 
-        TransmitCommChar(handlenumber, &H41)
-        TransmitCommChar(handlenumber, &H54)
-        TransmitCommChar(handlenumber, &H2B)
-        TransmitCommChar(handlenumber, &H43)
-        TransmitCommChar(handlenumber, &H53)
-        TransmitCommChar(handlenumber, &H4E)
-        TransmitCommChar(handlenumber, &H53)
-        TransmitCommChar(handlenumber, &H3D)
-        TransmitCommChar(handlenumber, &H34)
-        TransmitCommChar(handlenumber, &HD)
+        WriteFile(handlenumber, {&H41}, 1, 0, IntPtr.Zero)
+        WriteFile(handlenumber, {&H54}, 1, 0, IntPtr.Zero)
+        WriteFile(handlenumber, {&H2B}, 1, 0, IntPtr.Zero)
+        WriteFile(handlenumber, {&H43}, 1, 0, IntPtr.Zero)
+        WriteFile(handlenumber, {&H53}, 1, 0, IntPtr.Zero)
+        WriteFile(handlenumber, {&H4E}, 1, 0, IntPtr.Zero)
+        WriteFile(handlenumber, {&H53}, 1, 0, IntPtr.Zero)
+        WriteFile(handlenumber, {&H3D}, 1, 0, IntPtr.Zero)
+        WriteFile(handlenumber, {&H34}, 1, 0, IntPtr.Zero)
+        WriteFile(handlenumber, {&HD}, 1, 0, IntPtr.Zero)
         ReadFile(handlenumber, buffer, 12, iCount, Comport_OverlappedIO)
         modem_setting_echo_text = modem_setting_echo_text & "Bytes: " & iCount & " "
         modem_setting_echo_text = modem_setting_echo_text & Ascii_string_converter(buffer(0))
@@ -401,11 +407,11 @@ Partial Module interface_GSM_Modem
         modem_setting_echo_text = modem_setting_echo_text & vbLf
         iCount = 0
 
-        TransmitCommChar(handlenumber, &H41)
-        TransmitCommChar(handlenumber, &H54)
-        TransmitCommChar(handlenumber, &H26)
-        TransmitCommChar(handlenumber, &H57)
-        TransmitCommChar(handlenumber, &HD)
+        WriteFile(handlenumber, {&H41}, 1, 0, IntPtr.Zero)
+        WriteFile(handlenumber, {&H54}, 1, 0, IntPtr.Zero)
+        WriteFile(handlenumber, {&H26}, 1, 0, IntPtr.Zero)
+        WriteFile(handlenumber, {&H57}, 1, 0, IntPtr.Zero)
+        WriteFile(handlenumber, {&HD}, 1, 0, IntPtr.Zero)
         ReadFile(handlenumber, buffer, 7, iCount, Comport_OverlappedIO)
         modem_setting_echo_text = modem_setting_echo_text & "Bytes: " & iCount & " "
         modem_setting_echo_text = modem_setting_echo_text & Ascii_string_converter(buffer(0))
@@ -427,14 +433,14 @@ Partial Module interface_GSM_Modem
         modem_setting_echo_text = modem_setting_echo_text & vbLf
         iCount = 0
 
-        TransmitCommChar(handlenumber, &H41)
-        TransmitCommChar(handlenumber, &H54)
-        TransmitCommChar(handlenumber, &H5E)
-        TransmitCommChar(handlenumber, &H53)
-        TransmitCommChar(handlenumber, &H4D)
-        TransmitCommChar(handlenumber, &H53)
-        TransmitCommChar(handlenumber, &H4F)
-        TransmitCommChar(handlenumber, &HD)
+        WriteFile(handlenumber, {&H41}, 1, 0, IntPtr.Zero)
+        WriteFile(handlenumber, {&H54}, 1, 0, IntPtr.Zero)
+        WriteFile(handlenumber, {&H5E}, 1, 0, IntPtr.Zero)
+        WriteFile(handlenumber, {&H53}, 1, 0, IntPtr.Zero)
+        WriteFile(handlenumber, {&H4D}, 1, 0, IntPtr.Zero)
+        WriteFile(handlenumber, {&H53}, 1, 0, IntPtr.Zero)
+        WriteFile(handlenumber, {&H4F}, 1, 0, IntPtr.Zero)
+        WriteFile(handlenumber, {&HD}, 1, 0, IntPtr.Zero)
         ReadFile(handlenumber, buffer, 10, iCount, Comport_OverlappedIO)
         modem_setting_echo_text = modem_setting_echo_text & "Bytes: " & iCount & " "
         modem_setting_echo_text = modem_setting_echo_text & Ascii_string_converter(buffer(0))

@@ -203,7 +203,7 @@ Module uarts_function
             If Soc_ = 44 Then Soc_1_ = 54
             If Soc_ = 45 Then Soc_1_ = 58
             If Soc_ = 46 Then Soc_1_ = 62
-            If Soc_ = 47 Then Soc_1_ = 76
+            If Soc_ = 47 Then Soc_1_ = 66
             If Soc_ = 48 Then Soc_1_ = 70
             If Soc_ = 49 Then Soc_1_ = 74
             If Soc_ = 50 Then Soc_1_ = 77

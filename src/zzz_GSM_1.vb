@@ -22,7 +22,7 @@ Module zzz_GSM_1
     Public baudrate As Integer
     Public Anzahl_gesamt_anzahl As Integer
     Public Anzahl_schon_empfangen As Integer
-    Public Queuenumber As Integer
+    Public Queuenumber As String
     Public fortschrittsbalken_max_value As Integer
     Public Countdown As Integer
     Declare Auto Function CreateFile Lib "kernel32.dll" Alias "CreateFile" (ByVal lpFileName As String, ByVal dwDesiredAccess As Integer, ByVal dwShareMode As Integer, ByVal lpSecurityAttributes As IntPtr, ByVal dwCreationDisposition As Integer, ByVal dwFlagsAndAttributes As Integer, ByVal hTemplateFile As IntPtr) As IntPtr
@@ -32,8 +32,8 @@ Module zzz_GSM_1
     Declare Auto Function SetCommState Lib "kernel32.dll" (ByVal nCid As IntPtr, ByRef lpDCB As DCB) As Boolean
     Declare Auto Function GetCommTimeouts Lib "kernel32.dll" (ByVal hFile As IntPtr, ByRef lpCommTimeouts As COMMTIMEOUTS) As Boolean
     Declare Auto Function SetCommTimeouts Lib "kernel32.dll" (ByVal hFile As IntPtr, ByRef lpCommTimeouts As COMMTIMEOUTS) As Boolean
-    Declare Auto Function WriteFile Lib "kernel32.dll" (ByVal hFile As IntPtr, ByVal lpBuffer As Byte(), ByVal nNumberOfBytesToWrite As Integer, ByRef lpNumberOfBytesWritten As Integer, ByVal lpOverlapped As OVERLAPPED) As Boolean
-    Declare Auto Function ReadFile Lib "kernel32.dll" (ByVal hFile As IntPtr, ByVal lpBuffer As Byte(), ByVal nNumberOfBytesToRead As Integer, ByRef lpNumberOfBytesRead As Integer, ByVal lpOverlapped As OVERLAPPED) As Boolean
+    Declare Auto Function WriteFile Lib "kernel32.dll" (ByVal hFile As IntPtr, ByVal lpBuffer As Byte(), ByVal nNumberOfBytesToWrite As Integer, ByRef lpNumberOfBytesWritten As Integer, ByRef lpOverlapped As OVERLAPPED) As Boolean
+    Declare Auto Function ReadFile Lib "kernel32.dll" (ByVal hFile As IntPtr, ByVal lpBuffer As Byte(), ByVal nNumberOfBytesToRead As Integer, ByRef lpNumberOfBytesRead As Integer, ByRef lpOverlapped As OVERLAPPED) As Boolean
 
 
     Declare Auto Function CloseHandle Lib "kernel32.dll" (ByVal hObject As IntPtr) As Boolean
@@ -76,8 +76,9 @@ Module zzz_GSM_1
     ''' <summary>
     ''' Sends write_byte_all one byte at a time, optionally checks each echo, then reads
     ''' number_of_receiving_bytes into read_bytes. Works on handlenumber, not on a passed handle.
-    ''' Returns 0 on success, 1 when port state or timeouts cannot be set, 2 when an echo or the
-    ''' full reply does not arrive, and 3 when '-' or '.' is echoed for another byte.
+    ''' Returns 0 on success, 1 when port state or timeouts cannot be set, 2 when a byte cannot be
+    ''' written or an echo or the full reply does not arrive, and 3 when '-' or '.' is echoed for
+    ''' another byte.
     ''' </summary>
     Function interface_communication_mcu_comport(ByVal write_byte_all As Byte(), ByVal number_of_sending_bytes As Integer, ByRef echo_byte As Byte(), ByVal with_echo As Boolean, ByRef read_bytes As Byte(), ByVal number_of_receiving_bytes As Integer) As Integer
         Dim i As Integer
@@ -240,6 +241,10 @@ Module zzz_GSM_1
 
 
                         absend_ok = WriteFile(handlenumber, puffer_write, 1, nn, os_set)
+                        If absend_ok = False Then
+                            fehlercomm = 2
+                            GoTo ende
+                        End If
 
                         ' Progress example: with fortschrittsbalken_max_value 200 and 150 left
                         ' before this byte, Countdown becomes 149 and fortschrittsnummer becomes
@@ -303,9 +308,9 @@ Module zzz_GSM_1
 
                             End While
 
-                            ' Only the length of the last read is checked, so an empty final read
-                            ' gives 2.
-                            If antwort_length < 1 Then
+                            ' An empty final read, or a last byte that is not the sent one, gives
+                            ' 2.
+                            If antwort_length < 1 Or puffer_write(0) <> puffer_byte(0) Then
                                 fehlercomm = 2
                                 GoTo ende
 
@@ -326,6 +331,7 @@ Module zzz_GSM_1
                     n_2 = 0
 
                     Commto.ReadTotalTimeoutConstant = timeout_time_2
+                    ok_com_timeout = SetCommTimeouts(handlenumber, Commto)
 
 
                     lese_versuche = 0
@@ -334,11 +340,11 @@ Module zzz_GSM_1
                     'liest die bytes aus undstopt danach den Bearbeitungsloop
                     While (n_2 <> number_of_receiving_bytes) And lese_versuche <> anzahl_empfangswiederhlung
 
-                        ' Each read asks for number_of_receiving_bytes and appends at n_2. The
+                        ' Each read asks for the bytes still missing and appends at n_2. The
                         ' loop stops at that count or after anzahl_empfangswiederhlung reads. If
                         ' that limit is 0, nothing is read and any nonzero expected count ends in
                         ' 2.
-                        empf_ok = ReadFile(handlenumber, puffer, number_of_receiving_bytes, n_gelesen, os)
+                        empf_ok = ReadFile(handlenumber, puffer, number_of_receiving_bytes - n_2, n_gelesen, os)
 
                         lese_index = 0
                         ' Copies at most 20000 bytes per read, which fits puffer.
@@ -399,8 +405,7 @@ ende:
 
     ''' <summary>
     ''' Writes three ASCII '+' (43) in one WriteFile call on handlenumber, with no echo check and no
-    ''' read. Returns 1 when port state or timeouts cannot be set. The write result does not change
-    ''' the return value.
+    ''' read. Returns 1 when port state or timeouts cannot be set, and 2 when the write fails.
     ''' </summary>
     Function interface_sende_schnell_für_modem() As Integer
 
@@ -532,6 +537,7 @@ ende:
 
 
         absend_ok = WriteFile(handlenumber, puffer, 3, nn, os)
+        If Not absend_ok Then fehlernumber = 2
 
 ende:
 

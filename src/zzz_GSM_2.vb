@@ -75,9 +75,9 @@ Module zzz_GSM_2
         Dim RueckgabeText As String
         RueckgabeText = text
 
-        ' ReDim gives a fresh zeroed array with indices 0 to 20. Index 0 is the length and codes
-        ' start at index 1, so at most 20 characters fit.
-        ReDim bytes(20)
+        ' ReDim gives a fresh zeroed array with indices 0 to 20, or up to the text's length when it
+        ' is longer. Index 0 is the length and codes start at index 1.
+        ReDim bytes(Math.Max(20, Len(text)))
         If text = "" Then
             bytes(0) = 0
         Else

@@ -8,11 +8,12 @@ Module zzz_GSM_3
     Public current_software_path As String = Directory.GetCurrentDirectory()
 
     ''' <summary>
-    ''' Sets b to 0 on every call and does not read a. The interface call passed as a has already
+    ''' Sets b to 0 and returns a, the result of the interface call passed as a, which has already
     ''' run by the time this is entered.
     ''' </summary>
     Function Message_function(ByVal a As Integer, ByRef b As Integer)
         b = 0
+        Message_function = a
     End Function
     ''' <summary>
     ''' Being module-level, the dial reply text stays readable after maincall_modem_interface
@@ -151,7 +152,7 @@ Module zzz_GSM_3
         ' characters are collected; "CONNECT 9600" needs 12.
         If Message_function(interface_communication_mcu_comport(sending_bytes, 0, antwort_echo_byte, False, antwort_bytes, 1) + 100, number) <> 100 Then ' MODEM PC hat nicht geantwortet
             'gebe fehler bearbeitung zurück
-            GoTo Antwort_Modem_fertig_an_PC_zurückgeben
+            GoTo Fehler_sprung
         End If
         Modemantwort_anwählen = Modemantwort_anwählen & dec_ascii_wandler(antwort_bytes(0))
         ' Each check compares the whole text collected so far, so a result word is only recognised
@@ -345,13 +346,12 @@ Module zzz_GSM_3
         Debug.WriteLine("")
 
 
-' Reached after a result word matches or after the 17th read. The port is closed only when this
-' call opened it.
+' Reached after a failed first reply read, a matching result word or the 17th read. The port is
+' closed only when this call opened it.
 Fehler_sprung:
 
         If Comport_open_close = True Then interface_close_comport(interface_GSM_Modem.handlenumber)
 
-' The jump from the first reply read lands here, past the close above.
 Antwort_Modem_fertig_an_PC_zurückgeben:
         If Modemantwort_anwählen = "NO CARRIER" Then Funktionsausfuehrung = 1
         If Modemantwort_anwählen = "BUSY" Then Funktionsausfuehrung = 1

@@ -2,7 +2,8 @@
  * Stand-in for the Windows serial port calls of kernel32.dll, for running SYVETO under Mono on
  * Linux. SYVETO.exe.config maps "kernel32.dll" to this library (dllmap, only off Windows). Only
  * the calls the program makes are here: CreateFile, GetCommState, SetCommState,
- * GetCommTimeouts, SetCommTimeouts, ReadFile, WriteFile, TransmitCommChar and CloseHandle.
+ * GetCommTimeouts, SetCommTimeouts, ReadFile, WriteFile, TransmitCommChar, ClearCommError and
+ * CloseHandle.
  * A port name such as "COM3" or "\\.\COM12" is opened as a path relative to the working folder,
  * where a device stand-in links its pseudo-terminal. Handles are file descriptors (above 0),
  * -1 means failure.
@@ -223,6 +224,23 @@ int WriteFile(intptr_t handle, const uint8_t *buffer, int count, int *written)
 int TransmitCommChar(intptr_t handle, uint8_t c)
 {
     return find(handle) >= 0 && write((int)handle, &c, 1) == 1;
+}
+
+/* No line errors here: errors are 0 and the COMSTAT is flags, input queue, output queue. */
+int ClearCommError(intptr_t handle, uint32_t *errors, uint32_t *stat)
+{
+    int in = 0, out = 0;
+    if (find(handle) < 0 || ioctl((int)handle, FIONREAD, &in) != 0)
+        return 0;
+    ioctl((int)handle, TIOCOUTQ, &out);
+    if (errors)
+        *errors = 0;
+    if (stat) {
+        stat[0] = 0;
+        stat[1] = (uint32_t)in;
+        stat[2] = (uint32_t)out;
+    }
+    return 1;
 }
 
 /* Preloaded: Mono's SerialPort sets DTR and RTS, which a pseudo-terminal refuses. */
