@@ -68,6 +68,37 @@ Public Class Fenster_Tests
     End Sub
 
     <Fact>
+    Public Sub Send_and_dial_functions_report_a_missing_port()
+        Dim mistake As Integer
+        command_cx("COM9", "load on", 0, 0, "on", mistake)
+        Assert.Equal(1, mistake)
+        mistake = 0
+        Modem_communicaton("COM9", "0171234", "", mistake)
+        Assert.Equal(1, mistake)
+        Assert.Equal(1, command_cx_fettproz_pf_tf("COM9"))
+    End Sub
+
+    <Fact>
+    Public Sub Conversion_keeps_the_soc_table_rising_rounds_large_values_and_encodes_long_commands()
+        ' Menu state with only bit 2 set.
+        Dim regler As New CX_Regler
+        regler.Image(13) = 4
+        Dim soc As New List(Of Double)
+        For Each roh In {46, 47, 48}
+            regler.Uart(1) = roh
+            Laden(regler)
+            soc.Add(final_value_data.soc_gerundet_f)
+        Next
+        Assert.Equal({62.0, 66.0, 70.0}, soc)
+        Dim gerundet_wert As Double
+        function_runden(2500000.1234, gerundet_wert, 3)
+        Assert.Equal(2500000.123, gerundet_wert)
+        Dim befehl() As Byte = Nothing
+        Ascii_bytes_wandler("AT+CSNS=4&D0&K0&W+IPR=9600", befehl)
+        Assert.Equal({CByte(26), CByte(48)}, {befehl(0), befehl(26)})
+    End Sub
+
+    <Fact>
     Public Sub Print_draws_the_frame_and_the_tables()
         Laden(New CX_Regler)
         Using bild As New Bitmap(850, 1169), zeichnung As Graphics = Graphics.FromImage(bild)

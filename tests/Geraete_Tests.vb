@@ -41,6 +41,13 @@ Friend Class Geraet
         End SyncLock
     End Function
 
+    ''' <summary>
+    ''' Stops the stand-in: its port stays there, but nothing on it answers any more.
+    ''' </summary>
+    Public Sub Anhalten()
+        Process.Start("kill", "-STOP " & prozess.Id).WaitForExit()
+    End Sub
+
     Public Sub Dispose() Implements IDisposable.Dispose
         prozess.Kill()
         prozess.WaitForExit()
@@ -119,10 +126,13 @@ Public Class Geraete_Tests
     End Sub
 
     <Fact>
-    Public Sub Serial_1_464_1_sends_the_N_O_Q_sequence()
+    Public Sub Serial_1_464_1_sends_the_N_O_Q_sequence_and_ends_when_the_echoes_stop()
         Using regler As New Geraet("COM3", "--serial", "00,01,07,40,01")
             fenster.Button_Read.PerformClick()
             Assert.Equal({"frame %cxPHONAA", "frame %cxPHOO55", "frame %cxPHOQF760", "frame %cxPHONAA", "frame %cxPHOO55", "frame %cxPHOQF83C", "frame %cxPHONAA", "frame %cxPHOO55", "frame %cxPHOQF948"}, regler.Ausgabe().Skip(1).Take(9))
+            ' A silent controller: each of the 87 echo reads ends after its 1 s timeout.
+            regler.Anhalten()
+            Assert.True(Tasks.Task.Run(Function() command_cx_fettproz_pf_tf("COM3")).Wait(120000))
         End Using
     End Sub
 
@@ -142,6 +152,50 @@ Public Class Geraete_Tests
             Assert.Contains("eveninghours: 6, morninghours: 2", Werte())
             fenster.Button_HangUp.PerformClick()
             Assert.Equal({"modem ATE1", "modem AT&F", "modem AT+CSNS=4", "modem AT&W", "modem AT^SMSO", "modem ATD0171234", "modem ATH0"}, modem.Ausgabe().Where(Function(z) z.StartsWith("modem")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Modem_line_counts_the_queue_and_keeps_only_received_logger_bytes()
+        Using modem As New Geraet("COM4", "--modem")
+            Dim gesendet As String = "", fehler As String = "", text As String = "", logger As String = ""
+            function_Comport_open("COM4")
+            function_dial({0, 1, 7}, gesendet, fehler)
+            Thread.Sleep(300)
+            function_bytes_in_Queue(text)
+            Assert.StartsWith("Bytes in Queue: 16 ", text)
+            function_wait_for_connection_modem(text, 0)
+            ' Lead byte, 256 hex pairs with separators and the trailing byte: 770 characters.
+            function_dataloggerwerte(logger)
+            Assert.Equal(770, logger.Length)
+            modem.Anhalten()
+            logger = ""
+            function_dataloggerwerte(logger)
+            function_Comport_close()
+            Assert.Equal("", logger)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Other_dial_paths_connect()
+        Using modem As New Geraet("COM4", "--modem"), modem_2 As New Geraet("COM5", "--modem")
+            Dim antwort As String = "", mistake As Integer = 1
+            Assert.True(Tasks.Task.Run(Sub() Modem_communicaton("COM4", "0171234", antwort, mistake)).Wait(5000))
+            modem_port_schliessen()
+            Assert.Equal(0, mistake)
+            ' The reply comes back as decimal byte values: 67 79 78 78 69 67 84 is "CONNECT".
+            Assert.Contains("67797878696784", antwort)
+
+            echowartezeit_vorgabe = 1000 : antwortwartezeit_vorgabe = 1000
+            wiederholungen_warten_auf_echo_vorgabe = 3 : wiederholungen_warten_auf_antwort_vorgabe = 3
+            baudrate = 9600
+            Dim nummer(41) As Integer
+            For i = 0 To 6
+                nummer(i) = AscW("0171234"(i))
+            Next
+            Assert.Equal(0, maincall_modem_interface("COM5", nummer, 7, Nothing, True))
+            Assert.Equal("CONNECT 9600", Modemantwort_anwählen)
+            Assert.Contains("modem ATD0171234", modem_2.Ausgabe())
         End Using
     End Sub
 
