@@ -5,7 +5,8 @@ Partial Module interface_GSM_Modem
     ''' after each one for the device to echo it. Relies on handlenumber already holding an open
     ''' port handle; nothing here opens or closes it. Every call rewrites the port's line settings
     ''' and timeouts before sending. Any settings made earlier on the same handle are replaced. A
-    ''' command_to_send that matches no branch sends nothing.
+    ''' command_to_send that matches no branch sends nothing. mistake becomes 1 when the port
+    ''' settings cannot be applied, and 2 when the device keeps answering "?".
     ''' </summary>
     Public Function function_Commando_senden(ByVal comportname As String, ByVal command_to_send As String, ByVal value_old As Integer, ByVal value_new As Integer, ByVal switch As String, ByRef mistake As Integer) As Integer
         'programstart of serial port communication
@@ -47,7 +48,8 @@ Partial Module interface_GSM_Modem
         DCB.wReserved1 = 0
         'now again setting DCB settings
         Dim writeDCB As Boolean = SetCommState(handlenumber, DCB)
-        ' Fails when handlenumber holds no open port; every send and echo wait below would fail too.
+        ' Fails when handlenumber holds no open port; every send and echo wait below then fails
+        ' too.
         If Not writeDCB Then mistake = 1
         ' With ReadIntervalTimeout and ReadTotalTimeoutMultiplier at 0, a read's limit is the
         ' constant alone: 5000 ms per ReadFile call, however many bytes are requested. This one

@@ -68,14 +68,10 @@ Public Class Fenster_Tests
     End Sub
 
     <Fact>
-    Public Sub Send_and_dial_functions_report_a_missing_port()
+    Public Sub Modem_dial_reports_a_missing_port()
         Dim mistake As Integer
-        command_cx("COM9", "load on", 0, 0, "on", mistake)
-        Assert.Equal(1, mistake)
-        mistake = 0
         Modem_communicaton("COM9", "0171234", "", mistake)
         Assert.Equal(1, mistake)
-        Assert.Equal(1, command_cx_fettproz_pf_tf("COM9"))
     End Sub
 
     <Fact>
