@@ -331,7 +331,7 @@ Module zzz_GSM_1
                     n_2 = 0
 
                     Commto.ReadTotalTimeoutConstant = timeout_time_2
-                    ok_com_timeout = SetCommTimeouts(handlenumber, Commto)
+                    SetCommTimeouts(handlenumber, Commto)
 
 
                     lese_versuche = 0

@@ -352,7 +352,6 @@ Fehler_sprung:
 
         If Comport_open_close = True Then interface_close_comport(interface_GSM_Modem.handlenumber)
 
-Antwort_Modem_fertig_an_PC_zurückgeben:
         If Modemantwort_anwählen = "NO CARRIER" Then Funktionsausfuehrung = 1
         If Modemantwort_anwählen = "BUSY" Then Funktionsausfuehrung = 1
         If Modemantwort_anwählen = "NO ANSWER" Then Funktionsausfuehrung = 1
