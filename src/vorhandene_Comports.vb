@@ -1,4 +1,4 @@
-Module automatische_Comportsuche_2
+Module vorhandene_Comports
     ''' <summary>
     ''' Returns the raw Win32 handle as an Integer. A failed open gives INVALID_HANDLE_VALUE (-1),
     ''' which the &gt; 0 test below counts as not available.

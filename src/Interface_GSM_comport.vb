@@ -4,7 +4,7 @@ Imports System.IO.Ports
 Imports System.Runtime.CompilerServices
 
 
-Module zzz_GSM_1
+Module Interface_GSM_comport
 
 
     Public echowartezeit_vorgabe As Integer

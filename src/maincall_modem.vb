@@ -1,6 +1,6 @@
 Imports System.IO
 Imports System.IO.Ports
-Module zzz_GSM_3
+Module maincall_modem
     ''' <summary>
     ''' Read once, when the module is first used. Later changes to the working directory do not move
     ''' the setup file path built from it.

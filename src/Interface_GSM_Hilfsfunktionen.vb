@@ -1,4 +1,4 @@
-Module zzz_GSM_2
+Module Interface_GSM_Hilfsfunktionen
     Public Function Comporttest(ByVal Portname As String)
         Dim returnvalue
         Dim p_handle As Integer = -1
