@@ -6,7 +6,7 @@ Module Interface_GSM_Hilfsfunktionen
         returnvalue = 0
         ' The flags request read and write access with no sharing and open an existing device
         ' only, so a port already held by another program fails here just like a missing one.
-        p_handle = CreateFile(Portname, &HC0000000, 0&, IntPtr.Zero, 3, &H80, IntPtr.Zero)
+        p_handle = CreateFile(Portname, GENERIC_READ Or GENERIC_WRITE, 0, IntPtr.Zero, OPEN_EXISTING, &H80, IntPtr.Zero)
         ' -1 is the Win32 invalid-handle value, so the result is 0 when the port opened and 1 when
         ' it did not.
         If p_handle = -1 Then

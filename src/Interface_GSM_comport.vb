@@ -57,9 +57,8 @@ Module Interface_GSM_comport
         If Comporttest(Portname) = 1 Then
             fehlerport = 1
         Else
-            ' Opens for read and write (&HC0000000), unshared (0), existing device only (3 =
-            ' OPEN_EXISTING), normal attributes (&H80).
-            handleport = CreateFile(Portname, &HC0000000, 0, IntPtr.Zero, 3, &H80, IntPtr.Zero)
+            ' Opens unshared (0), with normal attributes (&H80).
+            handleport = CreateFile(Portname, GENERIC_READ Or GENERIC_WRITE, 0, IntPtr.Zero, OPEN_EXISTING, &H80, IntPtr.Zero)
 
 
             Debug.WriteLine(" ")
@@ -143,8 +142,8 @@ Module Interface_GSM_comport
 
         Else
 
-            ' 28 is the size of the Win32 DCB. The line runs 8 data bits, no parity (0) and one
-            ' stop bit (0 = ONESTOPBIT).
+            ' 28 is the size of the Win32 DCB. The line runs 8 data bits, no parity and one stop
+            ' bit.
             Dcb.DCBlength = 28
             Dcb.BaudRate = baudrate
             ' &H1011 sets fBinary (bit 0), enables DTR (bit 4) and enables RTS (bit 12).
@@ -154,8 +153,8 @@ Module Interface_GSM_comport
             Dcb.XonLim = 2048
             Dcb.XoffLim = 512
             Dcb.ByteSize = 8
-            Dcb.Parity = 0
-            Dcb.StopBits = 0
+            Dcb.Parity = NOPARITY
+            Dcb.StopBits = ONESTOPBIT
             Dcb.XonChar = &H11
             Dcb.XoffChar = &H13
             Dcb.ErrorChar = 0
@@ -475,8 +474,8 @@ ende:
         Dcb.XonLim = 2048
         Dcb.XoffLim = 512
         Dcb.ByteSize = 8
-        Dcb.Parity = 0
-        Dcb.StopBits = 0
+        Dcb.Parity = NOPARITY
+        Dcb.StopBits = ONESTOPBIT
         Dcb.XonChar = &H11
         Dcb.XoffChar = &H13
         Dcb.ErrorChar = 0

@@ -81,11 +81,11 @@ Module Interface_Modem
         Hilfsbuffer3 = Erstbuffer.GetBytes("a")
         Hilfsbuffer4 = Erstbuffer.GetBytes("a")
 
-        ' &HC0000000 asks for read and write access. Share mode 0 opens the port exclusively, 3
-        ' opens an existing device only, and &H80 means no overlapped flag, so ReadFile blocks.
+        ' Share mode 0 opens the port exclusively, and &H80 means no overlapped flag, so ReadFile
+        ' blocks.
         ' Ports above COM9 need the "\\.\COM10" name form.
-        Structures.handlenumber_modem = CreateFile(comportname, &HC0000000, 0, _
-                           IntPtr.Zero, 3, &H80, IntPtr.Zero)
+        Structures.handlenumber_modem = CreateFile(comportname, GENERIC_READ Or GENERIC_WRITE, 0, _
+                           IntPtr.Zero, OPEN_EXISTING, &H80, IntPtr.Zero)
 
         Dim dcb_setting As Structures.DCB
         ' 28 is the byte size of the Win32 DCB structure. SetCommState uses it to check the layout
@@ -100,10 +100,9 @@ Module Interface_Modem
         dcb_setting.XonLim = &H800
         dcb_setting.XoffLim = &H200
         dcb_setting.ByteSize = 8
-        ' With ByteSize 8, Parity 0 means no parity and StopBits 0 means one stop bit, so the line
-        ' runs at 9600 8N1.
-        dcb_setting.Parity = 0
-        dcb_setting.StopBits = 0
+        ' With ByteSize 8, no parity and one stop bit, the line runs at 9600 8N1.
+        dcb_setting.Parity = NOPARITY
+        dcb_setting.StopBits = ONESTOPBIT
         dcb_setting.XonChar = &H11
         dcb_setting.XoffChar = &H13
         dcb_setting.ErrorChar = 0
@@ -475,7 +474,7 @@ Module Interface_Modem
     ''' the handle again, so command_cx can open the port right after.
     ''' </summary>
     Public Function read_cx(ByVal comportname As String)
-        Dim handle As IntPtr = CreateFile(comportname, &HC0000000, 0, IntPtr.Zero, 3, &H80, IntPtr.Zero)
+        Dim handle As IntPtr = CreateFile(comportname, GENERIC_READ Or GENERIC_WRITE, 0, IntPtr.Zero, OPEN_EXISTING, &H80, IntPtr.Zero)
 
         Dim dcb_setting As Structures.DCB
         GetCommState(handle, dcb_setting)
@@ -485,8 +484,8 @@ Module Interface_Modem
         dcb_setting.XonLim = &H800
         dcb_setting.XoffLim = &H200
         dcb_setting.ByteSize = 8
-        dcb_setting.Parity = 0
-        dcb_setting.StopBits = 0
+        dcb_setting.Parity = NOPARITY
+        dcb_setting.StopBits = ONESTOPBIT
         dcb_setting.XonChar = &H11
         dcb_setting.XoffChar = &H13
         SetCommState(handle, dcb_setting)

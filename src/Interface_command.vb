@@ -456,11 +456,10 @@ break:
         poll_cx_9 = ASCIIFooEncoding.GetBytes(Chr(37))
 
 
-        ' &HC0000000 asks for read and write access, share mode 0 opens the port exclusively, 3
-        ' opens only an existing device and &H80 means normal attributes. The call fails while
-        ' Serial_Comport or another program holds the port. Ports above COM9 need the \\.\ prefix
-        ' in comportname.
-        comhandel = CreateFile(comportname, &HC0000000, 0, IntPtr.Zero, 3, &H80, IntPtr.Zero)
+        ' Share mode 0 opens the port exclusively and &H80 means normal attributes. The call fails
+        ' while Serial_Comport or another program holds the port. Ports above COM9 need the \\.\
+        ' prefix in comportname.
+        comhandel = CreateFile(comportname, GENERIC_READ Or GENERIC_WRITE, 0, IntPtr.Zero, OPEN_EXISTING, &H80, IntPtr.Zero)
         If comhandel = New IntPtr(-1) Then Return 1
 
         ''''' configure Port ''''''
@@ -473,10 +472,9 @@ break:
         dcbSerialParams.XonLim = 2048
         dcbSerialParams.XoffLim = 512
         dcbSerialParams.ByteSize = 8
-        dcbSerialParams.Parity = 0
-        ' In the DCB, Parity 0 means no parity and StopBits 0 means one stop bit. This matches the
-        ' 9600 baud, 8 data bit, no parity, one stop bit setup in command_cx.
-        dcbSerialParams.StopBits = 0
+        dcbSerialParams.Parity = NOPARITY
+        ' This matches the 9600 baud, 8 data bit, no parity, one stop bit setup in command_cx.
+        dcbSerialParams.StopBits = ONESTOPBIT
         dcbSerialParams.XonChar = &H11
         dcbSerialParams.XoffChar = &H13
         dcbSerialParams.ErrorChar = 0

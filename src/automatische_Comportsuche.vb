@@ -143,13 +143,13 @@ Module automatische_Comportsuche
 
                 ' comport bei win 7 öffnen
 
-                Handle = CreateFile(Port, &HC0000000, 0, _
-                    IntPtr.Zero, 3, &H80, _
+                Handle = CreateFile(Port, GENERIC_READ Or GENERIC_WRITE, 0, _
+                    IntPtr.Zero, OPEN_EXISTING, &H80, _
                     IntPtr.Zero)
 
 
                 ' The handle above was opened with read/write access and share mode 0, so no other
-                ' program can hold the port. It also uses OPEN_EXISTING (3) without the overlapped
+                ' program can hold the port. It also uses OPEN_EXISTING without the overlapped
                 ' flag, so each ReadFile blocks until its timeout.
                 GetCommState(Handle, DCB)
 
@@ -165,11 +165,10 @@ Module automatische_Comportsuche
                 ' are clear in 4113.
                 DCB.XonLim = 2048
                 DCB.XoffLim = 512
-                ' Together with 9600 baud this is 8N1: Parity 0 is no parity and StopBits 0 is one
-                ' stop bit.
+                ' Together with 9600 baud this is 8N1.
                 DCB.ByteSize = 8
-                DCB.Parity = 0
-                DCB.StopBits = 0
+                DCB.Parity = NOPARITY
+                DCB.StopBits = ONESTOPBIT
                 DCB.XonChar = &H11
                 DCB.XoffChar = &H13
                 DCB.ErrorChar = &H0

@@ -52,9 +52,9 @@ Partial Module interface_GSM_Modem
         DCB.XonLim = 2048
         DCB.XoffLim = 512
         DCB.ByteSize = 8
-        ' Parity 0 and StopBits 0 mean no parity and one stop bit, so the line runs 9600 8N1.
-        DCB.Parity = 0
-        DCB.StopBits = 0
+        ' The line runs 9600 8N1.
+        DCB.Parity = NOPARITY
+        DCB.StopBits = ONESTOPBIT
         DCB.XonChar = &H11
         DCB.XoffChar = &H13
         DCB.ErrorChar = 0
@@ -142,8 +142,8 @@ Partial Module interface_GSM_Modem
         DCB.XonLim = 2048
         DCB.XoffLim = 512
         DCB.ByteSize = 8
-        DCB.Parity = 0
-        DCB.StopBits = 0
+        DCB.Parity = NOPARITY
+        DCB.StopBits = ONESTOPBIT
         DCB.XonChar = &H11
         DCB.XoffChar = &H13
         DCB.ErrorChar = 0

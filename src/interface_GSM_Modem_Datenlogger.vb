@@ -51,8 +51,8 @@ Partial Module interface_GSM_Modem
         ' one stop bit. The logger side must use the same framing, or the received bytes come out
         ' garbled.
         dcb1.ByteSize = CByte(8)
-        dcb1.Parity = 0
-        dcb1.StopBits = 0
+        dcb1.Parity = NOPARITY
+        dcb1.StopBits = ONESTOPBIT
         ' 17 and 19 are the standard ASCII DC1 and DC3 codes that XON/XOFF flow control uses.
         dcb1.XonChar = 17
         dcb1.XoffChar = 19

@@ -33,10 +33,9 @@ Partial Module interface_GSM_Modem
         dcbCommPort.XonLim = 2048
         dcbCommPort.XoffLim = 512
         dcbCommPort.ByteSize = 8
-        dcbCommPort.Parity = 0
-        ' With Parity 0 and StopBits 0 the line runs at 9600 baud, 8 data bits, no parity and one
-        ' stop bit.
-        dcbCommPort.StopBits = 0
+        dcbCommPort.Parity = NOPARITY
+        ' The line runs at 9600 baud, 8 data bits, no parity and one stop bit.
+        dcbCommPort.StopBits = ONESTOPBIT
         dcbCommPort.XonChar = &H11
         dcbCommPort.XoffChar = &H13
         dcbCommPort.ErrorChar = 0
@@ -219,8 +218,8 @@ Partial Module interface_GSM_Modem
         dcbCommPort.XonLim = 2048
         dcbCommPort.XoffLim = 512
         dcbCommPort.ByteSize = 8
-        dcbCommPort.Parity = 0
-        dcbCommPort.StopBits = 0
+        dcbCommPort.Parity = NOPARITY
+        dcbCommPort.StopBits = ONESTOPBIT
         dcbCommPort.XonChar = &H11
         dcbCommPort.XoffChar = &H13
         dcbCommPort.ErrorChar = 0

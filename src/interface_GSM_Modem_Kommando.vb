@@ -27,17 +27,16 @@ Partial Module interface_GSM_Modem
         GetCommState(handlenumber, DCB)
         'Fill in some DCB values, especially set no RTS CTS
         DCB.DCBlength = 28 'this is essential for GetCommState
-        ' The line runs at 9600 baud with 8 data bits. In the Win32 encoding, Parity 0 means no
-        ' parity and StopBits 0 means one stop bit. The device must use the same framing, or its
-        ' echoes will not match.
+        ' The line runs at 9600 baud with 8 data bits, no parity and one stop bit. The device must
+        ' use the same framing, or its echoes will not match.
         DCB.BaudRate = 9600
         DCB.fBitFields = 4113
         DCB.wReserved = 0
         DCB.XonLim = 2048
         DCB.XoffLim = 512
         DCB.ByteSize = 8
-        DCB.Parity = 0
-        DCB.StopBits = 0
+        DCB.Parity = NOPARITY
+        DCB.StopBits = ONESTOPBIT
         ' 17 and 19 are the ASCII XON (DC1) and XOFF (DC3) characters. Whether they are acted on
         ' depends on the flags set in fBitFields.
         DCB.XonChar = 17

@@ -71,11 +71,10 @@ Module vorhandene_Comports
             'Achtung... Wichtig!! In der Systemsteuerung -> Verwaltung -> Computerverwaltung -> Geräte-Manager unter COM-Anschlüsse, je nach Betriebssystem muss man bei Com1-20 immer auf EIGENSCHAFTEN -> ERWEITERT stellen:
             'Anschluss-Einstellungen... zumindest mal auf FIFO_Puffer aktivieren...
             'nach erfolgreich gesetzten Einstellungen systemneustart...
-            i_handle_hardwarezugriff = CreateFile(c_import, &HC0000000, 0, IntPtr.Zero, 3, &H80, IntPtr.Zero)
-            ' The open above asks for read and write access (&HC0000000), share mode 0 for
-            ' exclusive use, 3 for OPEN_EXISTING and &H80 for normal attributes. A port held by
-            ' another program therefore counts as unavailable, the same as one that does not
-            ' exist.
+            i_handle_hardwarezugriff = CreateFile(c_import, GENERIC_READ Or GENERIC_WRITE, 0, IntPtr.Zero, OPEN_EXISTING, &H80, IntPtr.Zero)
+            ' The open above asks for share mode 0 for exclusive use and &H80 for normal
+            ' attributes. A port held by another program therefore counts as unavailable, the same
+            ' as one that does not exist.
             If (i_handle_hardwarezugriff > 0) Then 'nur wenn zugriff möglich ist... funktion weiter aufführen
                 If (i_index_comlink = 1) Then c1 = True
                 If (i_index_comlink = 2) Then c2 = True
