@@ -143,7 +143,7 @@ Module Drucken
         bb.DrawString("System data", fnt, Brushes.Black, 370, 60)
 
 
-        bb.DrawString(Convert.ToString("Date:"), fnt, Brushes.Black, 600, 50)
+        bb.DrawString("Date:", fnt, Brushes.Black, 600, 50)
         ' Convert.ToString on a DateTime uses the current culture's general format, which includes
         ' a time part. For DateTime.Today that time part always prints as midnight, 00:00:00.
         bb.DrawString(Convert.ToString(DateTime.Today), fnt, Brushes.Black, 600, 70)

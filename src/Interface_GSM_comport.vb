@@ -356,7 +356,7 @@ Module Interface_GSM_comport
                         n_2 = n_2 + n_gelesen
                         lese_versuche = lese_versuche + 1
 
-                        Queuenumber = "Queue_zahl: " & CStr(n_2) & vbLf & "number_of_receiving_bytes:  " & CStr(number_of_receiving_bytes) & vbLf & "n_2= " & CStr(n) & vbLf & "fortschrittsnummer: " & CStr(fortschrittsnummer) & vbLf & "Data_until_transmission_finished: " & CStr(data_until_transmission_finished - n_2)
+                        Queuenumber = "Queue_zahl: " & n_2 & vbLf & "number_of_receiving_bytes:  " & number_of_receiving_bytes & vbLf & "n_2= " & n & vbLf & "fortschrittsnummer: " & fortschrittsnummer & vbLf & "Data_until_transmission_finished: " & (data_until_transmission_finished - n_2)
 
                         ' While receiving, progress counts down by the bytes received so far.
                         ' data_until_transmission_finished itself is lowered only after the loop.

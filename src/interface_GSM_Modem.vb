@@ -121,10 +121,9 @@ Partial Module interface_GSM_Modem
         Dim Comport_CommTimeouts As New COMMTIMEOUTS()
         Dim encoding_variable As System.Text.Encoding
 
-        ' GetEncoding is Shared, so calling it through the not-yet-assigned variable works. Code
-        ' page 1252 gives one byte per character, so each byte array below is as long as its
+        ' Code page 1252 gives one byte per character, so each byte array below is as long as its
         ' literal.
-        encoding_variable = encoding_variable.GetEncoding(1252)
+        encoding_variable = Encoding.GetEncoding(1252)
 
         ' Achtung Buffer fest belegen !
         uartvalues_area = encoding_variable.GetBytes("aaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaa")
@@ -250,7 +249,7 @@ Partial Module interface_GSM_Modem
         Dim Comport_CommTimeouts As New COMMTIMEOUTS()
         Dim encoding_variable As System.Text.Encoding
 
-        encoding_variable = encoding_variable.GetEncoding(1252)
+        encoding_variable = Encoding.GetEncoding(1252)
 
         ' Uses the same settings as function_dial, so this works whether or not dialing ran
         ' before; function_Comport_open must have run.

@@ -50,7 +50,7 @@ Partial Module interface_GSM_Modem
         ' Together with the two lines below, this sets the framing to 8 data bits, no parity and
         ' one stop bit. The logger side must use the same framing, or the received bytes come out
         ' garbled.
-        dcb1.ByteSize = CByte(8)
+        dcb1.ByteSize = 8
         dcb1.Parity = NOPARITY
         dcb1.StopBits = ONESTOPBIT
         ' 17 and 19 are the standard ASCII DC1 and DC3 codes that XON/XOFF flow control uses.

@@ -188,7 +188,7 @@ Partial Module interface_GSM_Modem
         bytes_in_Queue_unsigned = comstat(1)
         ' The report holds two numbers: the byte count, then the raw return value of
         ' ClearCommError.
-        number_bytes_in_Queue = "Bytes in Queue: " & CType(bytes_in_Queue_unsigned, String) & "  Mistakenumber: " & CType(unsigned, String)
+        number_bytes_in_Queue = "Bytes in Queue: " & bytes_in_Queue_unsigned & "  Mistakenumber: " & unsigned
     End Function
     '------------------------- Function Receive a frame from RFID-Reader  Uart ------------------
 

@@ -695,10 +695,10 @@ retransmit_evening:
             nBytes = Nothing
             k = 0
             If z_0(0) = Asc("?") Then GoTo retransmit_evening
-            ' value_new picks the final character: 0 to 9 send "0" to "9", and 10 sends "A". The
-            ' Integer is compared with a Double, so the test is numeric. Any other value sends no
-            ' final character. The "?" test at the end then looks at whatever v_0 already held.
-            If value_new = CDbl("0") Then
+            ' value_new picks the final character: 0 to 9 send "0" to "9", and 10 sends "A". Any
+            ' other value sends no final character. The "?" test at the end then looks at whatever
+            ' v_0 already held.
+            If value_new = 0 Then
                 TransmitCommChar(handlenumber, Asc("0"))
                 '48 Retransmit-Routine einfügen
                 Do Until nBytes > 0 Or k = 30
@@ -709,7 +709,7 @@ retransmit_evening:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("1") Then
+            If value_new = 1 Then
                 TransmitCommChar(handlenumber, Asc("1"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
@@ -719,7 +719,7 @@ retransmit_evening:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("2") Then
+            If value_new = 2 Then
                 TransmitCommChar(handlenumber, Asc("2"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
@@ -729,7 +729,7 @@ retransmit_evening:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("3") Then
+            If value_new = 3 Then
                 TransmitCommChar(handlenumber, Asc("3"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
@@ -739,7 +739,7 @@ retransmit_evening:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("4") Then
+            If value_new = 4 Then
                 TransmitCommChar(handlenumber, Asc("4"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
@@ -749,7 +749,7 @@ retransmit_evening:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("5") Then
+            If value_new = 5 Then
                 TransmitCommChar(handlenumber, Asc("5"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
@@ -759,7 +759,7 @@ retransmit_evening:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("6") Then
+            If value_new = 6 Then
                 TransmitCommChar(handlenumber, Asc("6"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
@@ -769,7 +769,7 @@ retransmit_evening:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("7") Then
+            If value_new = 7 Then
                 TransmitCommChar(handlenumber, Asc("7"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
@@ -779,7 +779,7 @@ retransmit_evening:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("8") Then
+            If value_new = 8 Then
                 TransmitCommChar(handlenumber, Asc("8"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
@@ -789,7 +789,7 @@ retransmit_evening:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("9") Then
+            If value_new = 9 Then
                 TransmitCommChar(handlenumber, Asc("9"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
@@ -799,7 +799,7 @@ retransmit_evening:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("10") Then
+            If value_new = 10 Then
                 TransmitCommChar(handlenumber, Asc("A"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
@@ -902,7 +902,7 @@ retransmit_morning:
             nBytes = Nothing
             k = 0
             If z_0(0) = Asc("?") Then GoTo retransmit_morning
-            If value_new = CDbl("0") Then
+            If value_new = 0 Then
                 TransmitCommChar(handlenumber, Asc("0"))
                 '48 Retransmit-Routine einfügen
                 Do Until nBytes > 0 Or k = 30
@@ -913,7 +913,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("1") Then
+            If value_new = 1 Then
                 TransmitCommChar(handlenumber, Asc("1"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
@@ -923,7 +923,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("2") Then
+            If value_new = 2 Then
                 TransmitCommChar(handlenumber, Asc("2"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
@@ -933,7 +933,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("3") Then
+            If value_new = 3 Then
                 TransmitCommChar(handlenumber, Asc("3"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
@@ -943,7 +943,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("4") Then
+            If value_new = 4 Then
                 TransmitCommChar(handlenumber, Asc("4"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
@@ -953,7 +953,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("5") Then
+            If value_new = 5 Then
                 TransmitCommChar(handlenumber, Asc("5"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
@@ -963,7 +963,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("6") Then
+            If value_new = 6 Then
                 TransmitCommChar(handlenumber, Asc("6"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
@@ -973,7 +973,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("7") Then
+            If value_new = 7 Then
                 TransmitCommChar(handlenumber, Asc("7"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
@@ -983,7 +983,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("8") Then
+            If value_new = 8 Then
                 TransmitCommChar(handlenumber, Asc("8"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
@@ -993,7 +993,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("9") Then
+            If value_new = 9 Then
                 TransmitCommChar(handlenumber, Asc("9"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
@@ -1004,7 +1004,7 @@ retransmit_morning:
                 k = 0
             End If
 
-            If value_new = CDbl("10") Then
+            If value_new = 10 Then
                 TransmitCommChar(handlenumber, Asc("A"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
@@ -1153,7 +1153,7 @@ retransmit_morning:
             ' 9 give "1" to "9", and 10 to 13 give "A" to "D". For example, value_new 12 sends "C"
             ' and then "E". A value of 0, or any value above 13, sends neither, so the sequence
             ' ends after "M".
-            If value_new = CDbl("1") Then
+            If value_new = 1 Then
                 TransmitCommChar(handlenumber, Asc("1"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, z_0, 1, nBytes, osread)
@@ -1162,7 +1162,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("1") Then
+            If value_new = 1 Then
                 TransmitCommChar(handlenumber, Asc("E"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
@@ -1171,7 +1171,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("2") Then
+            If value_new = 2 Then
                 TransmitCommChar(handlenumber, Asc("2"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, z_0, 1, nBytes, osread)
@@ -1180,7 +1180,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("2") Then
+            If value_new = 2 Then
                 TransmitCommChar(handlenumber, Asc("E"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
@@ -1189,7 +1189,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("3") Then
+            If value_new = 3 Then
                 TransmitCommChar(handlenumber, Asc("3"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, z_0, 1, nBytes, osread)
@@ -1198,7 +1198,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("3") Then
+            If value_new = 3 Then
                 TransmitCommChar(handlenumber, Asc("E"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
@@ -1207,7 +1207,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("4") Then
+            If value_new = 4 Then
                 TransmitCommChar(handlenumber, Asc("4"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, z_0, 1, nBytes, osread)
@@ -1216,7 +1216,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("4") Then
+            If value_new = 4 Then
                 TransmitCommChar(handlenumber, Asc("E"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
@@ -1225,7 +1225,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("5") Then
+            If value_new = 5 Then
                 TransmitCommChar(handlenumber, Asc("5"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, z_0, 1, nBytes, osread)
@@ -1234,7 +1234,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("5") Then
+            If value_new = 5 Then
                 TransmitCommChar(handlenumber, Asc("E"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
@@ -1243,7 +1243,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("6") Then
+            If value_new = 6 Then
                 TransmitCommChar(handlenumber, Asc("6"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, z_0, 1, nBytes, osread)
@@ -1252,7 +1252,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("6") Then
+            If value_new = 6 Then
                 TransmitCommChar(handlenumber, Asc("E"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
@@ -1261,7 +1261,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("7") Then
+            If value_new = 7 Then
                 TransmitCommChar(handlenumber, Asc("7"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, z_0, 1, nBytes, osread)
@@ -1270,7 +1270,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("7") Then
+            If value_new = 7 Then
                 TransmitCommChar(handlenumber, Asc("E"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
@@ -1279,7 +1279,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("8") Then
+            If value_new = 8 Then
                 TransmitCommChar(handlenumber, Asc("8"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, z_0, 1, nBytes, osread)
@@ -1288,7 +1288,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("8") Then
+            If value_new = 8 Then
                 TransmitCommChar(handlenumber, Asc("E"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
@@ -1297,7 +1297,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("9") Then
+            If value_new = 9 Then
                 TransmitCommChar(handlenumber, Asc("9"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, z_0, 1, nBytes, osread)
@@ -1306,7 +1306,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("9") Then
+            If value_new = 9 Then
                 TransmitCommChar(handlenumber, Asc("E"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
@@ -1315,7 +1315,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("10") Then
+            If value_new = 10 Then
                 TransmitCommChar(handlenumber, Asc("A"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, z_0, 1, nBytes, osread)
@@ -1324,7 +1324,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("10") Then
+            If value_new = 10 Then
                 TransmitCommChar(handlenumber, Asc("E"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
@@ -1333,7 +1333,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("11") Then
+            If value_new = 11 Then
                 TransmitCommChar(handlenumber, Asc("B"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, z_0, 1, nBytes, osread)
@@ -1342,7 +1342,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("11") Then
+            If value_new = 11 Then
                 TransmitCommChar(handlenumber, Asc("E"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
@@ -1351,7 +1351,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("12") Then
+            If value_new = 12 Then
                 TransmitCommChar(handlenumber, Asc("C"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, z_0, 1, nBytes, osread)
@@ -1360,7 +1360,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("12") Then
+            If value_new = 12 Then
                 TransmitCommChar(handlenumber, Asc("E"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
@@ -1369,7 +1369,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("13") Then
+            If value_new = 13 Then
                 TransmitCommChar(handlenumber, Asc("D"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, z_0, 1, nBytes, osread)
@@ -1378,7 +1378,7 @@ retransmit_morning:
                 nBytes = Nothing
                 k = 0
             End If
-            If value_new = CDbl("13") Then
+            If value_new = 13 Then
                 TransmitCommChar(handlenumber, Asc("E"))
                 Do Until nBytes > 0 Or k = 30
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
