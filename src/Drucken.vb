@@ -20,29 +20,12 @@ Module Drucken
 
         Dim myBrush As SolidBrush
 
-        Dim n As Single
-        Dim pa As Point
-        Dim pc As Point
-        Dim pd As Point
-
-        Dim pu As Point
-        Dim pv As Point
 
         Dim Punkte() As Point
-        Dim pb As Integer
-        Dim p_logo As Integer
         Dim buffer_pen As Pen
         Dim gesamt_ausdruck_pen As Pen
         Dim logo_printed As Bitmap
 
-        Dim bufferx As Integer
-        Dim buffery As Integer
-        Dim linecounter As Integer
-        Dim voltagebar_max_length As Integer
-        Dim voltagebar_actual_count_day() As Integer
-        Dim voltagebar_actual_count_week() As Integer
-        Dim voltagebar_actual_count_month As Integer
-        Dim buffer_bar_length As Integer
         Dim text_format As StringFormat
 
         Dim print_position_x_day_1 As Integer
@@ -55,35 +38,13 @@ Module Drucken
 
         Dim print_position_x_day_7 As Integer
 
-        Dim print_position_x_day_8 As Integer
-        Dim print_position_x_day_9 As Integer
-        Dim print_position_x_day_10 As Integer
-        Dim print_position_x_day_11 As Integer
-        Dim print_position_x_day_12 As Integer
-
         Dim print_deltaX_days As Integer
 
-        Dim print_position_y_day_1 As Integer
-        Dim print_position_y_day_2 As Integer
-        Dim print_position_y_day_3 As Integer
-
-        Dim print_position_y_day_4 As Integer
-        Dim print_position_y_day_5 As Integer
-        Dim print_position_y_day_6 As Integer
-        Dim print_position_y_day_7 As Integer
-
-        Dim print_position_y_day_8 As Integer
-        Dim print_position_y_day_9 As Integer
-        Dim print_position_y_day_10 As Integer
-        Dim print_position_y_day_11 As Integer
-        Dim print_position_y_day_12 As Integer
 
         Dim print_position_x_week_1 As Integer
         Dim print_position_x_week_2 As Integer
         Dim print_position_x_week_3 As Integer
         Dim print_position_x_week_4 As Integer
-
-        Dim print_position_y_week_1 As Integer
 
         Dim print_deltaX_weeks As Integer
 
@@ -103,9 +64,6 @@ Module Drucken
 
         Dim print_deltaX_months As Integer
 
-        Dim print_position_y_month_1 As Integer
-
-        buffer_bar_length = 160
 
         Dim print_position_x_day As Integer
         Dim print_position_x_week As Integer
@@ -119,18 +77,9 @@ Module Drucken
         print_position_y_week = 200
 
 
-        ReDim voltagebar_actual_count_day(4)
-        ReDim voltagebar_actual_count_week(4)
-
-        linecounter = 0
-
-        bufferx = 0
         gesamt_ausdruck_pen = New Pen(schwarz_dia, 1)
 
         myBrush = New SolidBrush(schwarz_dia)
-        Dim rectBrush As SolidBrush
-
-        n = bb.MeasureString("X", fnt).Height
 
 
         text_format = New StringFormat(StringFormatFlags.NoWrap)
@@ -154,8 +103,6 @@ Module Drucken
         Dim dx As Integer
         Dim dy As Integer
 
-
-        Dim background_image As Drawing.Bitmap
 
 
         Dim line_end_horizontal As Integer
@@ -654,8 +601,6 @@ Module Drucken
         Dim rect As Rectangle = dd
         Dim sf As StringFormat
 
-        Dim rect_offset_x As Integer
-
         Dim deltaX_days As Integer
         Dim deltaX_day_1 As Integer
         Dim deltaX_day_2 As Integer
@@ -665,11 +610,7 @@ Module Drucken
         Dim deltaX_day_6 As Integer
         Dim deltaX_day_7 As Integer
 
-        Dim text_position_x As Integer
         Dim text_position_y As Integer
-        Dim table_position_x As Integer
-
-        Dim table_height As Integer
 
         Dim deltaX_week_1 As Integer
         Dim deltaX_week_2 As Integer
@@ -705,8 +646,6 @@ Module Drucken
         ' NoClip is not set, a line wider than rect.Width is cut off at the rectangle's right
         ' edge.
         sf = New StringFormat(StringFormatFlags.NoWrap)
-
-        Dim rectBrush As SolidBrush
 
 
         ' An empty TextBox gives an empty Lines array, so the loop body never runs and only the

@@ -93,7 +93,6 @@ Module Interface_GSM_comport
         Dim puffer_byte As Byte()
         Dim puffer_write As Byte()
         Dim absend_ok As Boolean
-        Dim empf_ok As Boolean
         Dim Commto As COMMTIMEOUTS
         Dim ok_com_timeout As Boolean
         Dim os As OVERLAPPED
@@ -103,7 +102,6 @@ Module Interface_GSM_comport
         Dim timeout_time_1 As Integer
         Dim timeout_time_2 As Integer
         Dim timeoutlanguage_1 As Integer
-        Dim timeoutlanguage_2 As Integer
 
         Dim anzahl_empfangswiederhlung As Integer
 
@@ -112,8 +110,6 @@ Module Interface_GSM_comport
         absend_ok = False
         ready = False
         ok_setcomm = False
-        empf_ok = False
-        empf_ok = False
         ok_com_timeout = False
 
 
@@ -198,7 +194,7 @@ Module Interface_GSM_comport
 
                     ' Pending input is read and only printed, so stale bytes are not taken as
                     ' echoes below. This step is skipped when nothing is sent.
-                    empf_ok = ReadFile(handlenumber, puffer, 100, n, os)
+                    ReadFile(handlenumber, puffer, 100, n, os)
 
                     Debug.WriteLine("puffer(0): " & puffer(0))
                     Debug.WriteLine("puffer(1): " & puffer(1))
@@ -260,11 +256,9 @@ Module Interface_GSM_comport
                             Commto.ReadTotalTimeoutConstant = timeout_time_1
 
 
-                            Dim ii As Integer
                             Dim antwort_length As Integer
                             Dim number_whiletimes As Integer
 
-                            ii = 0
                             antwort_length = 0
                             number_whiletimes = 0
 
@@ -289,7 +283,7 @@ Module Interface_GSM_comport
                             ' one are dropped until it comes back.
                             While ((puffer_write(0) <> puffer_byte(0)) And (number_whiletimes < timeoutlanguage_1))
 
-                                empf_ok = ReadFile(handlenumber, puffer_byte, 1, antwort_length, os_set)
+                                ReadFile(handlenumber, puffer_byte, 1, antwort_length, os_set)
 
                                 Debug.WriteLine("echo(0): " & puffer_byte(0))
 
@@ -343,7 +337,7 @@ Module Interface_GSM_comport
                         ' loop stops at that count or after anzahl_empfangswiederhlung reads. If
                         ' that limit is 0, nothing is read and any nonzero expected count ends in
                         ' 2.
-                        empf_ok = ReadFile(handlenumber, puffer, number_of_receiving_bytes - n_2, n_gelesen, os)
+                        ReadFile(handlenumber, puffer, number_of_receiving_bytes - n_2, n_gelesen, os)
 
                         lese_index = 0
                         ' Copies at most 20000 bytes per read, which fits puffer.
@@ -409,46 +403,28 @@ ende:
     Function interface_sende_schnell_für_modem() As Integer
 
 
-        Dim fehlercomm As Integer
         Dim fehlernumber As Integer
         Dim test As Boolean
 
-        Dim i As Int32
         Dim n As Int32
 
-        Dim r As Integer
         Dim puffer As Byte()
         Dim ready As Boolean
-        Dim ok_setcomm As Boolean
-        Dim puffer_byte As Byte()
-        Dim puffer_write As Byte()
         Dim absend_ok As Boolean
-        Dim empf_ok As Boolean
 
         Dim Dcb As DCB
         Dim Commto As COMMTIMEOUTS
 
-        Dim ok_com_timeout As Boolean
-
         Dim receiving_timeout As Integer
 
         Dim os As OVERLAPPED
-        Dim os_set As OVERLAPPED
 
         Dim nn As Integer
-
-        fehlercomm = 0
 
 
         absend_ok = False
         ready = False
-        ok_setcomm = False
-        empf_ok = False
         ready = False
-        ok_setcomm = False
-
-        empf_ok = False
-        ok_com_timeout = False
 
         receiving_timeout = 0
 
@@ -520,11 +496,9 @@ ende:
 
         End If
 
-        ReDim puffer_byte(1)
         ReDim puffer(101)
 
 
-        r = 0
         n = 0
 
         While (n <> 3)

@@ -30,7 +30,6 @@ Module Interface_Modem
     ''' </summary>
     Public Function Modem_communicaton_nur_einlesen(ByRef Antwortstring As String)
         Dim Bytereader(200) As Byte
-        Dim strbuffstring2 As New System.Text.ASCIIEncoding
         Dim Erstbuffer As Text.Encoding = System.Text.Encoding.GetEncoding(1252)
         ' The buffer takes the length of this filler string, not the declared 201 elements, so the
         ' filler must stay at least 67 bytes long for the read below. Positions the read does not
@@ -55,31 +54,9 @@ Module Interface_Modem
         mistake = 0
         Dim asciizeichen As Integer
 
-        Dim Bytetransmitter(1) As Byte
-        Dim Bytereader(1) As Byte
-        Dim Antwortereader(1) As Byte
-        Dim Antwortereaderr(1) As Byte
-        Dim Sendebuffer(1) As Byte
-        Dim Empfangsbuffer(1) As Byte
-        Dim Hilfsbuffer1(1) As Byte
-        Dim Hilfsbuffer2(1) As Byte
-        Dim Hilfsbuffer3(1) As Byte
-        Dim Hilfsbuffer4(1) As Byte
         Dim i As Integer
 
-        Dim strbuffstring2 As New System.Text.ASCIIEncoding
         Dim Erstbuffer As Text.Encoding = System.Text.Encoding.GetEncoding(1252)
-        ' Each GetBytes call replaces the declared two-element array with a one-byte array.
-        Bytetransmitter = Erstbuffer.GetBytes("a")
-        Bytereader = Erstbuffer.GetBytes("a")
-        Antwortereader = Erstbuffer.GetBytes("a")
-        Antwortereaderr = Erstbuffer.GetBytes("a")
-        Sendebuffer = Erstbuffer.GetBytes("a")
-        Empfangsbuffer = Erstbuffer.GetBytes("a")
-        Hilfsbuffer1 = Erstbuffer.GetBytes("a")
-        Hilfsbuffer2 = Erstbuffer.GetBytes("a")
-        Hilfsbuffer3 = Erstbuffer.GetBytes("a")
-        Hilfsbuffer4 = Erstbuffer.GetBytes("a")
 
         ' Share mode 0 opens the port exclusively, and &H80 means no overlapped flag, so ReadFile
         ' blocks.
@@ -440,7 +417,6 @@ Module Interface_Modem
     Public Function read_cx_modem_comPort(ByVal handlenumber As IntPtr)
 
 
-        Dim strbuffstring2 As New System.Text.ASCIIEncoding
         Dim area_to_read As Text.Encoding = System.Text.Encoding.GetEncoding(1252)
         ' The filler lengths fix the array sizes. uartvalues_area must hold at least 79 bytes and
         ' dataloggervalues_area at least 770 bytes for the reads below.

@@ -32,7 +32,6 @@ Module Interface_command
     Function command_cx(ByVal comportname As String, ByVal command_to_send As String, ByVal value_old As Integer, ByVal value_new As Integer, ByVal switch As String, ByRef mistake As Integer) As Integer
 
         Dim count_recv As Integer
-        Dim ByteCount As Integer
         Dim Buffer As Byte()
         Dim counter As Integer
 
@@ -45,7 +44,6 @@ Module Interface_command
         Dim time_old As ULong
         Dim time_new As ULong
         Dim timediff As ULong
-        Dim dez_hex As Integer
         Dim dez_value(1) As String
 
 
@@ -57,8 +55,8 @@ Module Interface_command
 
                 ' Only "on" and "off" are handled. Any other switch leaves dez_value empty, so
                 ' bytes 7 and 8 stay 0.
-                If switch = "on" Then dez_hex = dez_hex_converter(value_old + value_new, dez_value(0), dez_value(1))
-                If switch = "off" Then dez_hex = dez_hex_converter(value_old - value_new, dez_value(0), dez_value(1))
+                If switch = "on" Then dez_hex_converter(value_old + value_new, dez_value(0), dez_value(1))
+                If switch = "off" Then dez_hex_converter(value_old - value_new, dez_value(0), dez_value(1))
                 buf(0) = &H25
                 buf(1) = &H63
                 buf(2) = &H78
@@ -104,8 +102,8 @@ Module Interface_command
 
             Case Is = "menustate2"
 
-                If switch = "on" Then dez_hex = dez_hex_converter(value_old + value_new, dez_value(0), dez_value(1))
-                If switch = "off" Then dez_hex = dez_hex_converter(value_old - value_new, dez_value(0), dez_value(1))
+                If switch = "on" Then dez_hex_converter(value_old + value_new, dez_value(0), dez_value(1))
+                If switch = "off" Then dez_hex_converter(value_old - value_new, dez_value(0), dez_value(1))
 
                 buf(0) = &H25
                 buf(1) = &H63
@@ -265,7 +263,6 @@ Module Interface_command
         timer = 0
         time_old = 10
         time_new = 10
-        ByteCount = 769
         counter = 0
         Buffer = New [Byte](100) {}
         Buffer(0) = &H0
@@ -432,11 +429,8 @@ break:
         Dim rs_pf_tf_14(1) As Byte
         Dim rs_pf_tf_15(1) As Byte
         Dim rs_pf_tf_16(1) As Byte
-        Dim rs_pf_tf_17(1) As Byte
         Dim rs_pf_tf_18(1) As Byte
-        Dim rs_pf_tf_19(1) As Byte
 
-        Dim scope_prestr As New System.Text.ASCIIEncoding
         Dim ASCIIFooEncoding As Encoding
 
         ASCIIFooEncoding = Encoding.GetEncoding(1252)

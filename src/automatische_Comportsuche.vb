@@ -132,7 +132,6 @@ Module automatische_Comportsuche
 
             If verfügbarkeit_an_ausgewertetem_port = True Then
 
-                Dim myEncoding As New ASCIIEncoding
                 Dim encode As Encoding = System.Text.Encoding.GetEncoding(1252)
 
                 ' The buffers are refilled with 'a' (byte 97 in code page 1252) for every port.
@@ -176,7 +175,7 @@ Module automatische_Comportsuche
                 DCB.EvtChar = &H0
                 DCB.wReserved1 = 0
 
-                Dim success As Boolean = SetCommState(Handle, DCB)
+                SetCommState(Handle, DCB)
 
 
                 ' setting the timeout values

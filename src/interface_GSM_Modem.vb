@@ -112,10 +112,9 @@ Partial Module interface_GSM_Modem
     ''' </summary>
     Public Function function_dial(ByVal dialnumber() As Integer, ByRef transmitted_string As String, ByRef Fehler_nachricht As String)
 
-        Dim myAsciiEncoding As New ASCIIEncoding()
         Dim buffer() As Byte
         Dim iCount As Integer
-        Dim i, j As Integer
+        Dim i As Integer
         Dim Comport_DCB As New DCB()
         Dim Comport_OverlappedIO As New OVERLAPPED()
         Dim Comport_CommTimeouts As New COMMTIMEOUTS()
@@ -240,10 +239,8 @@ Partial Module interface_GSM_Modem
     ''' </summary>
     Public Function function_modem_transmit_settings_1(ByRef modem_setting_echo_text As String)
 
-        Dim myAsciiEncoding As New System.Text.ASCIIEncoding()
         Dim buffer() As Byte
         Dim iCount As Integer
-        Dim i, j As Integer
         Dim Comport_DCB As New DCB()
         Dim Comport_OverlappedIO As New OVERLAPPED()
         Dim Comport_CommTimeouts As New COMMTIMEOUTS()

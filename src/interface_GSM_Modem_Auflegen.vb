@@ -15,10 +15,6 @@ Partial Module interface_GSM_Modem
         Dim COMMTIMEOUTS As Structures.COMMTIMEOUTS
         Dim DCB As Structures.DCB
 
-        Dim retVal As Boolean
-
-
-        Dim objascii_handle As New ASCIIEncoding
 
         Dim hallo_kitten As System.Text.Encoding
         hallo_kitten = System.Text.Encoding.GetEncoding(1252)
@@ -62,7 +58,7 @@ Partial Module interface_GSM_Modem
         DCB.EvtChar = 0
         DCB.wReserved1 = 0
         Dim lpOverlapped As Structures.OVERLAPPED
-        retVal = SetCommState(handlenumber, DCB)
+        SetCommState(handlenumber, DCB)
 
 
         'setting timeouts
@@ -110,10 +106,6 @@ Partial Module interface_GSM_Modem
         Dim COMMTIMEOUTS As Structures.COMMTIMEOUTS
         Dim DCB As Structures.DCB
 
-        Dim retVal As Boolean
-
-
-        Dim objascii_handle As New ASCIIEncoding
 
         Dim hallo_kitten As System.Text.Encoding
         hallo_kitten = System.Text.Encoding.GetEncoding(1252)
@@ -151,7 +143,7 @@ Partial Module interface_GSM_Modem
         DCB.EvtChar = 0
         DCB.wReserved1 = 0
         Dim lpOverlapped As Structures.OVERLAPPED
-        retVal = SetCommState(handlenumber, DCB)
+        SetCommState(handlenumber, DCB)
 
 
         'setting timeouts

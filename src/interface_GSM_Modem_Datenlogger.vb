@@ -11,7 +11,6 @@ Partial Module interface_GSM_Modem
     ''' </summary>
     Public Function function_dataloggerwerte(ByRef datalogger_string As String)
 
-        Dim ascii As New System.Text.ASCIIEncoding
         ' The receive buffer is refilled before every read, so a short or silent reply cannot
         ' leave bytes over from an earlier call.
         ' Code page 1252 is a single-byte encoding, so each character of the fill string becomes
@@ -65,10 +64,9 @@ Partial Module interface_GSM_Modem
         ' The same OVERLAPPED variable is handed to ReadFile below. It is declared here and not
         ' filled in beforehand.
         Dim overlapped1 As OVERLAPPED
-        Dim t As Boolean
         ' The port must be fully configured before the request character goes out below. Otherwise
         ' the reply could arrive at the old speed or framing.
-        t = SetCommState(handlenumber, dcb1)
+        SetCommState(handlenumber, dcb1)
 
         ' The timeouts must be set before ReadFile runs, or the read uses whatever timeouts the
         ' port had before. If all of those were zero, Win32 applies no read timeout, and ReadFile
@@ -86,12 +84,10 @@ Partial Module interface_GSM_Modem
         ' Both write values at zero mean Win32 applies no total timeout to writes on this handle.
         ct1.WriteTotalTimeoutConstant = 0
         ct1.WriteTotalTimeoutMultiplier = 0
-        Dim success5 As Integer
         ' These timeouts stay on the handle after this function returns, so later reads and writes
         ' on handlenumber use them too.
         SetCommTimeouts(handlenumber, ct1)
 
-        Dim u_raffer As Integer
         ' TransmitCommChar places this byte ahead of any data still waiting in the output buffer.
         ' The request is sent only after the port state and timeouts have been applied.
         TransmitCommChar(handlenumber, 33) '! Zeichen 33

@@ -9,9 +9,7 @@ Partial Module interface_GSM_Modem
     '------------------------- Function Receive a frame from modem  Network Wait ------------------
 
     Public Function function_wait_for_connection_modem(ByRef string_from_modem As String, ByRef Number_of_bytes_gelesen As Int32)
-        Dim i As Int32
         Dim ascii_array_inquiry_modem() As Byte
-        Dim ASCIIEncoding_obj_mod As New System.Text.ASCIIEncoding()
         Dim encoding_obj_mod As System.Text.Encoding
         encoding_obj_mod = Encoding.GetEncoding(1252)
 
@@ -46,8 +44,7 @@ Partial Module interface_GSM_Modem
 
 
         Dim overl As Structures.OVERLAPPED
-        Dim nret As Boolean
-        nret = SetCommState(handlenumber, dcbCommPort)
+        SetCommState(handlenumber, dcbCommPort)
 
 
         Dim newTimeout As Structures.COMMTIMEOUTS
@@ -194,10 +191,6 @@ Partial Module interface_GSM_Modem
 
     Public Function function_Uartwerte(ByRef uart_string As String)
 
-        Dim i As Int32
-        Dim ascii_array_inquiry() As Byte
-        Dim ASCIIEncoding_obj As New System.Text.ASCIIEncoding()
-
         Dim encoding_obj As System.Text.Encoding
         encoding_obj = Encoding.GetEncoding(1252)
 
@@ -228,8 +221,7 @@ Partial Module interface_GSM_Modem
         dcbCommPort.wReserved1 = 0
 
         Dim overl As Structures.OVERLAPPED
-        Dim nret As Boolean
-        nret = SetCommState(handlenumber, dcbCommPort)
+        SetCommState(handlenumber, dcbCommPort)
 
         Dim newTimeout As Structures.COMMTIMEOUTS
 

@@ -14,9 +14,7 @@ Partial Module interface_GSM_Modem
         Dim DCB As Structures.DCB
         Dim osread As Structures.OVERLAPPED
         Dim TimeOuts As Structures.COMMTIMEOUTS
-        Dim value_now As Integer
         Dim entwederoder As Integer '(Define_entwederOder CB_Hotkeys)
-        Dim ASCII As New Text.ASCIIEncoding()
         Dim Windows1252 As Text.Encoding = Text.Encoding.GetEncoding(1252)
         ' Every call replaces the shared arrays Structures.uartvalues_area and
         ' Structures.dataloggervalues_area with new arrays filled with "a" (byte 97 in
@@ -63,12 +61,11 @@ Partial Module interface_GSM_Modem
         'end of serial port open communication programming
         Dim k As Integer = 0
         Dim sendungen As Integer = 0
-        Dim print As String = 0
         ' Each buffer has an upper bound of 1, so it holds two bytes, and every read fills only
         ' element 0. The buffers are not cleared between characters; only the hours branches
         ' clear them when they start or restart. After a read that returns nothing, element 0
         ' still holds its earlier content: 0 on a first pass, or the byte stored before.
-        Dim b_0(1), c_0(1), x_0(1), p_0(1), h_0(1), y_0(1), s_0(1), z_0(1), v_0(1), k_0(1) As Byte
+        Dim b_0(1), c_0(1), x_0(1), p_0(1), h_0(1), y_0(1), s_0(1), z_0(1), v_0(1) As Byte
         k = 0
         '################### begin code ##################################
         If command_to_send = "menuestate" Then
@@ -78,12 +75,11 @@ Partial Module interface_GSM_Modem
             ' switch leaves both elements Nothing. Nothing matches none of "0" to "F", so no digit
             ' is sent and the command ends after "G".
             Dim zweiteziffer(1) As String
-            Dim Result_zweiteziffer As Integer
             If switch = "on" Then
-                Result_zweiteziffer = dez_hex_converter((value_old + value_new), zweiteziffer(0), zweiteziffer(1))
+                dez_hex_converter((value_old + value_new), zweiteziffer(0), zweiteziffer(1))
             End If
             If switch = "off" Then
-                Result_zweiteziffer = dez_hex_converter((value_old - value_new), zweiteziffer(0), zweiteziffer(1))
+                dez_hex_converter((value_old - value_new), zweiteziffer(0), zweiteziffer(1))
             End If
             ' menuestate sends %, c, x, P, H, O and G, then zweiteziffer(1), then zweiteziffer(0).
             ' Element 1 always goes out before element 0. An element is sent only when it is
@@ -487,15 +483,14 @@ Partial Module interface_GSM_Modem
             End If
         ElseIf command_to_send = "menustate2" Then
             Dim zweiteziffer(1) As String
-            Dim Result_zweiteziffer As Integer
             'zweiteziffer setzen
             If switch = "on" Then
                 ' menustate2 builds its digits the same way as menuestate. The seventh character
                 ' is "H" where menuestate sends "G", and no echoes are logged.
-                Result_zweiteziffer = dez_hex_converter((value_old + value_new), zweiteziffer(0), zweiteziffer(1))
+                dez_hex_converter((value_old + value_new), zweiteziffer(0), zweiteziffer(1))
             End If
             If switch = "off" Then
-                Result_zweiteziffer = dez_hex_converter((value_old - value_new), zweiteziffer(0), zweiteziffer(1))
+                dez_hex_converter((value_old - value_new), zweiteziffer(0), zweiteziffer(1))
             End If
             TransmitCommChar(handlenumber, Asc("%"))
             Do Until nBytes > 0 Or k = 30

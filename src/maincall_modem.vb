@@ -372,11 +372,7 @@ Fehler_sprung:
         Dim sending_bytes(100) As Byte
         Dim antwort_echo_byte(30) As Byte
 
-        Dim dialnumber_bytes(100) As Byte
-
         Dim Funktionsausfuehrung As Integer
-        Dim aktuelle_antwort As String
-        Dim Modemantwort_anwählen As String
 
 
         '+++
@@ -399,8 +395,6 @@ Fehler_sprung:
         Dim sending_bytes(100) As Byte
         Dim antwort_echo_byte(30) As Byte
 
-        Dim Funktionsausfuehrung As Integer
-        Dim aktuelle_antwort As String
         Dim Modemantwort_anwählen As String
 
 
@@ -641,7 +635,6 @@ fehler_sprung:
         Dim antwort_bytes(100) As Byte
         Dim antwort_echo_byte(40) As Byte
         Dim sending_bytes(100) As Byte
-        Dim dialnumber_bytes(100) As Byte
 
         If Comport_open_close = True Then
             If Message_function(interface_open_comport(ComPort, interface_GSM_Modem.handlenumber), number) <> 0 Then
@@ -847,7 +840,6 @@ fehler_sprung:
             MyReader = New StreamReader(SourceFile)
 
             MyReader.ReadLine()
-            Dim bytearray(100) As Byte
             ' Past the end of the file ReadLine gives Nothing, and that is passed to
             ' Ascii_bytes_wandler as is. A file with fewer than 21 lines therefore leaves the
             ' later slots to whatever that conversion makes of Nothing.

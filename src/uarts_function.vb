@@ -394,9 +394,6 @@ Module uarts_function
     End Function
 
     Public Function function_genauer_Modulstrom(ByVal genauer_Modulstrom_roh As Integer, ByVal typ As String, ByRef genauer_Modulstrom_ergebnis As Double) As Double
-        Const Imcx = 1024
-        Dim ua As Double
-        Dim ub As Integer
         Dim real_modulstromstrom As Integer = 0
 
         If typ = "10 A" Then real_modulstromstrom = 10
