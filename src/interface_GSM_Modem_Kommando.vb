@@ -104,7 +104,7 @@ Partial Module interface_GSM_Modem
             ' next Do Until would exit at once without reading the echo of the new character. k is
             ' reset so the next character gets its own 30 attempts. Every wait below depends on
             ' this pair of resets.
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             TransmitCommChar(handlenumber, Asc("c"))
             Do Until nBytes > 0 Or k = 30
@@ -112,7 +112,7 @@ Partial Module interface_GSM_Modem
                 k += 1
             Loop
             Debug.WriteLine("menuestate echo_1(0)  " & c_0(0) & "  i= " & k)
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             '443 x=x position
             TransmitCommChar(handlenumber, Asc("x"))
@@ -121,7 +121,7 @@ Partial Module interface_GSM_Modem
                 k += 1
             Loop
             Debug.WriteLine("menuestate echo_2(0)  " & x_0(0) & "  i= " & k)
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             'P
             TransmitCommChar(handlenumber, Asc("P"))
@@ -130,7 +130,7 @@ Partial Module interface_GSM_Modem
                 k += 1
             Loop
             Debug.WriteLine("menuestate echo_3(0)  " & p_0(0) & "  i= " & k)
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             'H
             TransmitCommChar(handlenumber, Asc("H"))
@@ -139,7 +139,7 @@ Partial Module interface_GSM_Modem
                 k += 1
             Loop
             Debug.WriteLine("menuestate echo_4(0)  " & h_0(0) & "  i= " & k)
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             'O
             TransmitCommChar(handlenumber, Asc("O"))
@@ -148,7 +148,7 @@ Partial Module interface_GSM_Modem
                 k += 1
             Loop
             Debug.WriteLine("menuestate echo_5(0)  " & y_0(0) & "  i= " & k)
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             'G
             TransmitCommChar(handlenumber, Asc("G"))
@@ -157,7 +157,7 @@ Partial Module interface_GSM_Modem
                 k += 1
             Loop
             Debug.WriteLine("menuestate echo_6(0)  " & s_0(0) & "  i= " & k)
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             'zweiteziffer
             If zweiteziffer(1) = "0" Then
@@ -167,7 +167,7 @@ Partial Module interface_GSM_Modem
                     k += 1
                 Loop
                 Debug.WriteLine("menuestate echo_7(0)  " & z_0(0) & "  i= " & k)
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If zweiteziffer(1) = "1" Then
@@ -177,7 +177,7 @@ Partial Module interface_GSM_Modem
                     k += 1
                 Loop
                 Debug.WriteLine("menuestate echo_7(0)  " & z_0(0) & "  i= " & k)
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If zweiteziffer(1) = "2" Then
@@ -187,7 +187,7 @@ Partial Module interface_GSM_Modem
                     k += 1
                 Loop
                 Debug.WriteLine("menuestate echo_7(0)  " & z_0(0) & "  i= " & k)
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If zweiteziffer(1) = "3" Then
@@ -197,7 +197,7 @@ Partial Module interface_GSM_Modem
                     k += 1
                 Loop
                 Debug.WriteLine("menuestate echo_7(0)  " & z_0(0) & "  i= " & k)
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If zweiteziffer(1) = "4" Then
@@ -207,7 +207,7 @@ Partial Module interface_GSM_Modem
                     k += 1
                 Loop
                 Debug.WriteLine("menuestate echo_7(0)  " & z_0(0) & "  i= " & k)
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If zweiteziffer(1) = "5" Then
@@ -217,7 +217,7 @@ Partial Module interface_GSM_Modem
                     k += 1
                 Loop
                 Debug.WriteLine("menuestate echo_7(0)  " & z_0(0) & "  i= " & k)
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If zweiteziffer(1) = "6" Then
@@ -227,7 +227,7 @@ Partial Module interface_GSM_Modem
                     k += 1
                 Loop
                 Debug.WriteLine("menuestate echo_7(0)  " & z_0(0) & "  i= " & k)
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If zweiteziffer(1) = "7" Then
@@ -237,7 +237,7 @@ Partial Module interface_GSM_Modem
                     k += 1
                 Loop
                 Debug.WriteLine("menuestate echo_7(0)  " & z_0(0) & "  i= " & k)
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If zweiteziffer(1) = "8" Then
@@ -247,7 +247,7 @@ Partial Module interface_GSM_Modem
                     k += 1
                 Loop
                 Debug.WriteLine("menuestate echo_7(0)  " & z_0(0) & "  i= " & k)
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If zweiteziffer(1) = "9" Then
@@ -257,7 +257,7 @@ Partial Module interface_GSM_Modem
                     k += 1
                 Loop
                 Debug.WriteLine("menuestate echo_7(0)  " & z_0(0) & "  i= " & k)
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If zweiteziffer(1) = "A" Then
@@ -267,7 +267,7 @@ Partial Module interface_GSM_Modem
                     k += 1
                 Loop
                 Debug.WriteLine("menuestate echo_7(0)  " & z_0(0) & "  i= " & k)
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If zweiteziffer(1) = "B" Then
@@ -277,7 +277,7 @@ Partial Module interface_GSM_Modem
                     k += 1
                 Loop
                 Debug.WriteLine("menuestate echo_7(0)  " & z_0(0) & "  i= " & k)
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If zweiteziffer(1) = "C" Then
@@ -287,7 +287,7 @@ Partial Module interface_GSM_Modem
                     k += 1
                 Loop
                 Debug.WriteLine("menuestate echo_7(0)  " & z_0(0) & "  i= " & k)
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If zweiteziffer(1) = "D" Then
@@ -297,7 +297,7 @@ Partial Module interface_GSM_Modem
                     k += 1
                 Loop
                 Debug.WriteLine("menuestate echo_7(0)  " & z_0(0) & "  i= " & k)
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If zweiteziffer(1) = "E" Then
@@ -307,7 +307,7 @@ Partial Module interface_GSM_Modem
                     k += 1
                 Loop
                 Debug.WriteLine("menuestate echo_7(0)  " & z_0(0) & "  i= " & k)
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If zweiteziffer(1) = "F" Then
@@ -317,7 +317,7 @@ Partial Module interface_GSM_Modem
                     k += 1
                 Loop
                 Debug.WriteLine("menuestate echo_7(0)  " & z_0(0) & "  i= " & k)
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             'diez
@@ -328,7 +328,7 @@ Partial Module interface_GSM_Modem
                     k += 1
                 Loop
                 Debug.WriteLine("menuestate echo_8(0)  " & v_0(0) & "  i= " & k)
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If zweiteziffer(0) = "1" Then
@@ -338,7 +338,7 @@ Partial Module interface_GSM_Modem
                     k += 1
                 Loop
                 Debug.WriteLine("menuestate echo_8(0)  " & v_0(0) & "  i= " & k)
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If zweiteziffer(0) = "2" Then
@@ -348,7 +348,7 @@ Partial Module interface_GSM_Modem
                     k += 1
                 Loop
                 Debug.WriteLine("menuestate echo_8(0)  " & v_0(0) & "  i= " & k)
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If zweiteziffer(0) = "3" Then
@@ -358,7 +358,7 @@ Partial Module interface_GSM_Modem
                     k += 1
                 Loop
                 Debug.WriteLine("menuestate echo_8(0)  " & v_0(0) & "  i= " & k)
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If zweiteziffer(0) = "4" Then
@@ -368,7 +368,7 @@ Partial Module interface_GSM_Modem
                     k += 1
                 Loop
                 Debug.WriteLine("menuestate echo_8(0)  " & v_0(0) & "  i= " & k)
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If zweiteziffer(0) = "5" Then
@@ -378,7 +378,7 @@ Partial Module interface_GSM_Modem
                     k += 1
                 Loop
                 Debug.WriteLine("menuestate echo_8(0)  " & v_0(0) & "  i= " & k)
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If zweiteziffer(0) = "6" Then
@@ -388,7 +388,7 @@ Partial Module interface_GSM_Modem
                     k += 1
                 Loop
                 Debug.WriteLine("menuestate echo_8(0)  " & v_0(0) & "  i= " & k)
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If zweiteziffer(0) = "7" Then
@@ -398,7 +398,7 @@ Partial Module interface_GSM_Modem
                     k += 1
                 Loop
                 Debug.WriteLine("menuestate echo_8(0)  " & v_0(0) & "  i= " & k)
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If zweiteziffer(0) = "8" Then
@@ -408,7 +408,7 @@ Partial Module interface_GSM_Modem
                     k += 1
                 Loop
                 Debug.WriteLine("menuestate echo_8(0)  " & v_0(0) & "  i= " & k)
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If zweiteziffer(0) = "9" Then
@@ -418,7 +418,7 @@ Partial Module interface_GSM_Modem
                     k += 1
                 Loop
                 Debug.WriteLine("menuestate echo_8(0)  " & v_0(0) & "  i= " & k)
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If zweiteziffer(0) = "A" Then
@@ -428,7 +428,7 @@ Partial Module interface_GSM_Modem
                     k += 1
                 Loop
                 Debug.WriteLine("menuestate echo_8(0)  " & v_0(0) & "  i= " & k)
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If zweiteziffer(0) = "B" Then
@@ -438,7 +438,7 @@ Partial Module interface_GSM_Modem
                     k += 1
                 Loop
                 Debug.WriteLine("menuestate echo_8(0)  " & v_0(0) & "  i= " & k)
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If zweiteziffer(0) = "C" Then
@@ -448,7 +448,7 @@ Partial Module interface_GSM_Modem
                     k += 1
                 Loop
                 Debug.WriteLine("menuestate echo_8(0)  " & v_0(0) & "  i= " & k)
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If zweiteziffer(0) = "D" Then
@@ -458,7 +458,7 @@ Partial Module interface_GSM_Modem
                     k += 1
                 Loop
                 Debug.WriteLine("menuestate echo_8(0)  " & v_0(0) & "  i= " & k)
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If zweiteziffer(0) = "E" Then
@@ -468,7 +468,7 @@ Partial Module interface_GSM_Modem
                     k += 1
                 Loop
                 Debug.WriteLine("menuestate echo_8(0)  " & v_0(0) & "  i= " & k)
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If zweiteziffer(0) = "F" Then
@@ -478,7 +478,7 @@ Partial Module interface_GSM_Modem
                     k += 1
                 Loop
                 Debug.WriteLine("menuestate echo_8(0)  " & v_0(0) & "  i= " & k)
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
         ElseIf command_to_send = "menustate2" Then
@@ -497,14 +497,14 @@ Partial Module interface_GSM_Modem
                 ReadFile(handlenumber, b_0, 1, nBytes, osread)
                 k += 1
             Loop
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             TransmitCommChar(handlenumber, Asc("c"))
             Do Until nBytes > 0 Or k = 30
                 ReadFile(handlenumber, c_0, 1, nBytes, osread)
                 k += 1
             Loop
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             '443 x=x position
             TransmitCommChar(handlenumber, Asc("x"))
@@ -512,7 +512,7 @@ Partial Module interface_GSM_Modem
                 ReadFile(handlenumber, x_0, 1, nBytes, osread)
                 k += 1
             Loop
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             'P
             TransmitCommChar(handlenumber, Asc("P"))
@@ -520,7 +520,7 @@ Partial Module interface_GSM_Modem
                 ReadFile(handlenumber, p_0, 1, nBytes, osread)
                 k += 1
             Loop
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             'H
             TransmitCommChar(handlenumber, Asc("H"))
@@ -528,7 +528,7 @@ Partial Module interface_GSM_Modem
                 ReadFile(handlenumber, h_0, 1, nBytes, osread)
                 k += 1
             Loop
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             'O
             TransmitCommChar(handlenumber, Asc("O"))
@@ -536,7 +536,7 @@ Partial Module interface_GSM_Modem
                 ReadFile(handlenumber, y_0, 1, nBytes, osread)
                 k += 1
             Loop
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             'H
             TransmitCommChar(handlenumber, Asc("H"))
@@ -544,7 +544,7 @@ Partial Module interface_GSM_Modem
                 ReadFile(handlenumber, s_0, 1, nBytes, osread)
                 k += 1
             Loop
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             'zweiteziffer
             If zweiteziffer(1) = "0" Then TransmitCommChar(handlenumber, Asc("0"))
@@ -567,7 +567,7 @@ Partial Module interface_GSM_Modem
                 ReadFile(handlenumber, z_0, 1, nBytes, osread)
                 k += 1
             Loop
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             'dieziffer
             If zweiteziffer(0) = "0" Then TransmitCommChar(handlenumber, Asc("0"))
@@ -590,7 +590,7 @@ Partial Module interface_GSM_Modem
                 ReadFile(handlenumber, v_0, 1, nBytes, osread)
                 k += 1
             Loop
-            nBytes = Nothing
+            nBytes = 0
             k = 0
         ElseIf command_to_send = "eveninghours" Then 'Status of LCD Dispaly(call cregister and check answer)
 ' Restart point for eveninghours. An echo of "?" after any character jumps back here and resends
@@ -610,7 +610,7 @@ retransmit_evening:
             ' The logged value is the numeric byte read back. It is printed whether or not the "?"
             ' test that follows sends the sequence back to the start.
             Debug.WriteLine("eveninghours echo_0(0) :37 :  " & b_0(0))
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             '63? and if the answer is ? = error then retransmit first char and start from beginning
             If b_0(0) = Asc("?") Then GoTo retransmit_evening
@@ -622,7 +622,7 @@ retransmit_evening:
                 k += 1
             Loop
             Debug.WriteLine("eveninghours echo_1(0) :99 :   " & c_0(0))
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             If c_0(0) = Asc("?") Then GoTo retransmit_evening
             'Demand value:120
@@ -633,7 +633,7 @@ retransmit_evening:
                 k += 1
             Loop
             Debug.WriteLine("eveninghours echo_2(0) :120 :  " & x_0(0))
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             If x_0(0) = Asc("?") Then GoTo retransmit_evening
             'P
@@ -643,7 +643,7 @@ retransmit_evening:
                 k += 1
             Loop
             Debug.WriteLine("eveninghours echo_3(0) :80 :  " & p_0(0))
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             If p_0(0) = Asc("?") Then GoTo retransmit_evening
             'H
@@ -654,7 +654,7 @@ retransmit_evening:
                 k += 1
             Loop
             Debug.WriteLine("eveninghours echo_4(0) :72 :  " & h_0(0))
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             If h_0(0) = Asc("?") Then GoTo retransmit_evening
             'O
@@ -665,7 +665,7 @@ retransmit_evening:
                 k += 1
             Loop
             Debug.WriteLine("eveninghours echo_5(0) :72 :  " & y_0(0))
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             If y_0(0) = Asc("?") Then GoTo retransmit_evening
             'Demand value "Range":73
@@ -676,7 +676,7 @@ retransmit_evening:
                 k += 1
             Loop
             Debug.WriteLine("eveninghours echo_6(0) :73 :  " & s_0(0))
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             If s_0(0) = Asc("?") Then GoTo retransmit_evening
             ' After "I", a "0" is always sent before the value character, whatever value_new is.
@@ -687,7 +687,7 @@ retransmit_evening:
                 k += 1
             Loop
             Debug.WriteLine("eveninghours echo_7(0) :48 :  " & z_0(0))
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             If z_0(0) = Asc("?") Then GoTo retransmit_evening
             ' value_new picks the final character: 0 to 9 send "0" to "9", and 10 sends "A". Any
@@ -701,7 +701,7 @@ retransmit_evening:
                     k += 1
                 Loop
                 Debug.WriteLine("eveninghours echo_8(0) :48 :  " & v_0(0))
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 1 Then
@@ -711,7 +711,7 @@ retransmit_evening:
                     k += 1
                 Loop
                 Debug.WriteLine("eveninghours echo_8(0) :49 :  " & v_0(0))
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 2 Then
@@ -721,7 +721,7 @@ retransmit_evening:
                     k += 1
                 Loop
                 Debug.WriteLine("eveninghours echo_8(0) :50 :  " & v_0(0))
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 3 Then
@@ -731,7 +731,7 @@ retransmit_evening:
                     k += 1
                 Loop
                 Debug.WriteLine("eveninghours echo_8(0) :51 :  " & v_0(0))
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 4 Then
@@ -741,7 +741,7 @@ retransmit_evening:
                     k += 1
                 Loop
                 Debug.WriteLine("eveninghours echo_8(0) :52 :  " & v_0(0))
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 5 Then
@@ -751,7 +751,7 @@ retransmit_evening:
                     k += 1
                 Loop
                 Debug.WriteLine("eveninghours echo_8(0) :53 :  " & v_0(0))
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 6 Then
@@ -761,7 +761,7 @@ retransmit_evening:
                     k += 1
                 Loop
                 Debug.WriteLine("eveninghours echo_8(0) :54 :  " & v_0(0))
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 7 Then
@@ -771,7 +771,7 @@ retransmit_evening:
                     k += 1
                 Loop
                 Debug.WriteLine("eveninghours echo_8(0) :55 :  " & v_0(0))
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 8 Then
@@ -781,7 +781,7 @@ retransmit_evening:
                     k += 1
                 Loop
                 Debug.WriteLine("eveninghours echo_8(0) :56 :  " & v_0(0))
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 9 Then
@@ -791,7 +791,7 @@ retransmit_evening:
                     k += 1
                 Loop
                 Debug.WriteLine("eveninghours echo_8(0) :57 :  " & v_0(0))
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 10 Then
@@ -801,7 +801,7 @@ retransmit_evening:
                     k += 1
                 Loop
                 Debug.WriteLine("eveninghours echo_8(0) :65 :  " & v_0(0))
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             ' This is the only check on the value character. A "?" here restarts the whole
@@ -820,7 +820,7 @@ retransmit_morning:
                 k += 1
             Loop
             Debug.WriteLine("morninghours echo_0(0) :  " & b_0(0))
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             '63? and if the answer is ? = error then retransmit first char and start from beginning
             If b_0(0) = Asc("?") Then GoTo retransmit_morning
@@ -832,7 +832,7 @@ retransmit_morning:
                 k += 1
             Loop
             Debug.WriteLine("morninghours echo_1(0) :  " & c_0(0))
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             If c_0(0) = Asc("?") Then GoTo retransmit_morning
             'Demand value:120
@@ -843,7 +843,7 @@ retransmit_morning:
                 k += 1
             Loop
             Debug.WriteLine("morninghours echo_2(0) :  " & x_0(0))
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             If x_0(0) = Asc("?") Then GoTo retransmit_morning
             'P
@@ -853,7 +853,7 @@ retransmit_morning:
                 k += 1
             Loop
             Debug.WriteLine("morninghours echo_3(0) :  " & p_0(0))
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             If p_0(0) = Asc("?") Then GoTo retransmit_morning
             'H
@@ -864,7 +864,7 @@ retransmit_morning:
                 k += 1
             Loop
             Debug.WriteLine("morninghours echo_4(0) :  " & h_0(0))
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             If h_0(0) = Asc("?") Then GoTo retransmit_morning
             'O
@@ -875,7 +875,7 @@ retransmit_morning:
                 k += 1
             Loop
             Debug.WriteLine("morninghours echo_5(0) :  " & y_0(0))
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             If y_0(0) = Asc("?") Then GoTo retransmit_morning
             'J
@@ -885,7 +885,7 @@ retransmit_morning:
                 k += 1
             Loop
             Debug.WriteLine("morninghours echo_6(0) :  " & s_0(0))
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             If s_0(0) = Asc("?") Then GoTo retransmit_morning
             TransmitCommChar(handlenumber, Asc("0"))
@@ -894,7 +894,7 @@ retransmit_morning:
                 k += 1
             Loop
             Debug.WriteLine("morninghours echo_7(0) :  " & z_0(0))
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             If z_0(0) = Asc("?") Then GoTo retransmit_morning
             If value_new = 0 Then
@@ -905,7 +905,7 @@ retransmit_morning:
                     k += 1
                 Loop
                 Debug.WriteLine("morninghours echo_8(0) :  " & v_0(0))
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 1 Then
@@ -915,7 +915,7 @@ retransmit_morning:
                     k += 1
                 Loop
                 Debug.WriteLine("morninghours echo_8(0) :  " & v_0(0))
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 2 Then
@@ -925,7 +925,7 @@ retransmit_morning:
                     k += 1
                 Loop
                 Debug.WriteLine("morninghours echo_8(0) :  " & v_0(0))
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 3 Then
@@ -935,7 +935,7 @@ retransmit_morning:
                     k += 1
                 Loop
                 Debug.WriteLine("morninghours echo_8(0) :  " & v_0(0))
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 4 Then
@@ -945,7 +945,7 @@ retransmit_morning:
                     k += 1
                 Loop
                 Debug.WriteLine("morninghours echo_8(0) :  " & v_0(0))
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 5 Then
@@ -955,7 +955,7 @@ retransmit_morning:
                     k += 1
                 Loop
                 Debug.WriteLine("morninghours echo_8(0) :  " & v_0(0))
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 6 Then
@@ -965,7 +965,7 @@ retransmit_morning:
                     k += 1
                 Loop
                 Debug.WriteLine("morninghours echo_8(0) :  " & v_0(0))
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 7 Then
@@ -975,7 +975,7 @@ retransmit_morning:
                     k += 1
                 Loop
                 Debug.WriteLine("morninghours echo_8(0) :  " & v_0(0))
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 8 Then
@@ -985,7 +985,7 @@ retransmit_morning:
                     k += 1
                 Loop
                 Debug.WriteLine("morninghours echo_8(0) :  " & v_0(0))
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 9 Then
@@ -995,7 +995,7 @@ retransmit_morning:
                     k += 1
                 Loop
                 Debug.WriteLine("morninghours echo_8(0) :  " & v_0(0))
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
 
@@ -1006,7 +1006,7 @@ retransmit_morning:
                     k += 1
                 Loop
                 Debug.WriteLine("morninghours echo_8(0) :  " & v_0(0))
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
 
@@ -1019,14 +1019,14 @@ retransmit_morning:
                 ReadFile(handlenumber, b_0, 1, nBytes, osread)
                 k += 1
             Loop
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             TransmitCommChar(handlenumber, Asc("c"))
             Do Until nBytes > 0 Or k = 30
                 ReadFile(handlenumber, c_0, 1, nBytes, osread)
                 k += 1
             Loop
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             'Cregister
             TransmitCommChar(handlenumber, Asc("x"))
@@ -1034,7 +1034,7 @@ retransmit_morning:
                 ReadFile(handlenumber, x_0, 1, nBytes, osread)
                 k += 1
             Loop
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             'P
             TransmitCommChar(handlenumber, Asc("P"))
@@ -1042,7 +1042,7 @@ retransmit_morning:
                 ReadFile(handlenumber, p_0, 1, nBytes, osread)
                 k += 1
             Loop
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             'H
             TransmitCommChar(handlenumber, Asc("H"))
@@ -1050,7 +1050,7 @@ retransmit_morning:
                 ReadFile(handlenumber, h_0, 1, nBytes, osread)
                 k += 1
             Loop
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             'O
             TransmitCommChar(handlenumber, Asc("O"))
@@ -1058,7 +1058,7 @@ retransmit_morning:
                 ReadFile(handlenumber, y_0, 1, nBytes, osread)
                 k += 1
             Loop
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             'L
             TransmitCommChar(handlenumber, Asc("L"))
@@ -1066,7 +1066,7 @@ retransmit_morning:
                 ReadFile(handlenumber, s_0, 1, nBytes, osread)
                 k += 1
             Loop
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             'A
             TransmitCommChar(handlenumber, Asc("A"))
@@ -1074,7 +1074,7 @@ retransmit_morning:
                 ReadFile(handlenumber, z_0, 1, nBytes, osread)
                 k += 1
             Loop
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             'A
             TransmitCommChar(handlenumber, Asc("A"))
@@ -1082,7 +1082,7 @@ retransmit_morning:
                 ReadFile(handlenumber, v_0, 1, nBytes, osread)
                 k += 1
             Loop
-            nBytes = Nothing
+            nBytes = 0
             k = 0
 
         ElseIf command_to_send = "nightlevel" Then 'Status of LCD Dispaly(call cregister and check answer)
@@ -1093,7 +1093,7 @@ retransmit_morning:
                 ReadFile(handlenumber, b_0, 1, nBytes, osread)
                 k += 1
             Loop
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             'Selection of register 0 body 0
             TransmitCommChar(handlenumber, Asc("c"))
@@ -1101,7 +1101,7 @@ retransmit_morning:
                 ReadFile(handlenumber, c_0, 1, nBytes, osread)
                 k += 1
             Loop
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             'Demand value:120
             TransmitCommChar(handlenumber, Asc("x"))
@@ -1110,7 +1110,7 @@ retransmit_morning:
                 ReadFile(handlenumber, x_0, 1, nBytes, osread)
                 k += 1
             Loop
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             'P
             TransmitCommChar(handlenumber, Asc("P"))
@@ -1118,7 +1118,7 @@ retransmit_morning:
                 ReadFile(handlenumber, p_0, 1, nBytes, osread)
                 k += 1
             Loop
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             'H
             TransmitCommChar(handlenumber, Asc("H"))
@@ -1126,7 +1126,7 @@ retransmit_morning:
                 ReadFile(handlenumber, h_0, 1, nBytes, osread)
                 k += 1
             Loop
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             'O
             TransmitCommChar(handlenumber, Asc("O"))
@@ -1134,7 +1134,7 @@ retransmit_morning:
                 ReadFile(handlenumber, y_0, 1, nBytes, osread)
                 k += 1
             Loop
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             'M
             TransmitCommChar(handlenumber, Asc("M"))
@@ -1142,7 +1142,7 @@ retransmit_morning:
                 ReadFile(handlenumber, s_0, 1, nBytes, osread)
                 k += 1
             Loop
-            nBytes = Nothing
+            nBytes = 0
             k = 0
             ' Each pair of tests sends value_new as one hex character followed by "E". Values 1 to
             ' 9 give "1" to "9", and 10 to 13 give "A" to "D". For example, value_new 12 sends "C"
@@ -1154,7 +1154,7 @@ retransmit_morning:
                     ReadFile(handlenumber, z_0, 1, nBytes, osread)
                     k += 1
                 Loop
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 1 Then
@@ -1163,7 +1163,7 @@ retransmit_morning:
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
                     k += 1
                 Loop
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 2 Then
@@ -1172,7 +1172,7 @@ retransmit_morning:
                     ReadFile(handlenumber, z_0, 1, nBytes, osread)
                     k += 1
                 Loop
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 2 Then
@@ -1181,7 +1181,7 @@ retransmit_morning:
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
                     k += 1
                 Loop
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 3 Then
@@ -1190,7 +1190,7 @@ retransmit_morning:
                     ReadFile(handlenumber, z_0, 1, nBytes, osread)
                     k += 1
                 Loop
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 3 Then
@@ -1199,7 +1199,7 @@ retransmit_morning:
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
                     k += 1
                 Loop
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 4 Then
@@ -1208,7 +1208,7 @@ retransmit_morning:
                     ReadFile(handlenumber, z_0, 1, nBytes, osread)
                     k += 1
                 Loop
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 4 Then
@@ -1217,7 +1217,7 @@ retransmit_morning:
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
                     k += 1
                 Loop
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 5 Then
@@ -1226,7 +1226,7 @@ retransmit_morning:
                     ReadFile(handlenumber, z_0, 1, nBytes, osread)
                     k += 1
                 Loop
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 5 Then
@@ -1235,7 +1235,7 @@ retransmit_morning:
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
                     k += 1
                 Loop
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 6 Then
@@ -1244,7 +1244,7 @@ retransmit_morning:
                     ReadFile(handlenumber, z_0, 1, nBytes, osread)
                     k += 1
                 Loop
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 6 Then
@@ -1253,7 +1253,7 @@ retransmit_morning:
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
                     k += 1
                 Loop
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 7 Then
@@ -1262,7 +1262,7 @@ retransmit_morning:
                     ReadFile(handlenumber, z_0, 1, nBytes, osread)
                     k += 1
                 Loop
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 7 Then
@@ -1271,7 +1271,7 @@ retransmit_morning:
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
                     k += 1
                 Loop
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 8 Then
@@ -1280,7 +1280,7 @@ retransmit_morning:
                     ReadFile(handlenumber, z_0, 1, nBytes, osread)
                     k += 1
                 Loop
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 8 Then
@@ -1289,7 +1289,7 @@ retransmit_morning:
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
                     k += 1
                 Loop
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 9 Then
@@ -1298,7 +1298,7 @@ retransmit_morning:
                     ReadFile(handlenumber, z_0, 1, nBytes, osread)
                     k += 1
                 Loop
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 9 Then
@@ -1307,7 +1307,7 @@ retransmit_morning:
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
                     k += 1
                 Loop
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 10 Then
@@ -1316,7 +1316,7 @@ retransmit_morning:
                     ReadFile(handlenumber, z_0, 1, nBytes, osread)
                     k += 1
                 Loop
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 10 Then
@@ -1325,7 +1325,7 @@ retransmit_morning:
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
                     k += 1
                 Loop
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 11 Then
@@ -1334,7 +1334,7 @@ retransmit_morning:
                     ReadFile(handlenumber, z_0, 1, nBytes, osread)
                     k += 1
                 Loop
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 11 Then
@@ -1343,7 +1343,7 @@ retransmit_morning:
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
                     k += 1
                 Loop
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 12 Then
@@ -1352,7 +1352,7 @@ retransmit_morning:
                     ReadFile(handlenumber, z_0, 1, nBytes, osread)
                     k += 1
                 Loop
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 12 Then
@@ -1361,7 +1361,7 @@ retransmit_morning:
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
                     k += 1
                 Loop
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 13 Then
@@ -1370,7 +1370,7 @@ retransmit_morning:
                     ReadFile(handlenumber, z_0, 1, nBytes, osread)
                     k += 1
                 Loop
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
             If value_new = 13 Then
@@ -1379,7 +1379,7 @@ retransmit_morning:
                     ReadFile(handlenumber, v_0, 1, nBytes, osread)
                     k += 1
                 Loop
-                nBytes = Nothing
+                nBytes = 0
                 k = 0
             End If
 
