@@ -37,7 +37,7 @@ Module Interface_GSM_comport
 
 
     Declare Auto Function CloseHandle Lib "kernel32.dll" (ByVal hObject As IntPtr) As Boolean
-    Declare Function TransmitCommChar Lib "kernel32.dll" (ByVal nCid As IntPtr, ByVal kuk As Byte) As Integer
+    Declare Function TransmitCommChar Lib "kernel32.dll" (ByVal nCid As IntPtr, ByVal zeichen As Byte) As Integer
 
 
 

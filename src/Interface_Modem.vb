@@ -22,7 +22,7 @@ Module Interface_Modem
 
     Declare Auto Function CloseHandle Lib "kernel32.dll" (ByVal hObject As IntPtr) As Boolean
 
-    Declare Function TransmitCommChar Lib "kernel32.dll" Alias "TransmitCommChar" (ByVal nCid As IntPtr, ByVal kuk As Byte) As Integer
+    Declare Function TransmitCommChar Lib "kernel32.dll" Alias "TransmitCommChar" (ByVal nCid As IntPtr, ByVal zeichen As Byte) As Integer
 
     ''' <summary>
     ''' Reads more of the modem's reply on the handle that Modem_communicaton opened, so that call
@@ -30,11 +30,11 @@ Module Interface_Modem
     ''' </summary>
     Public Function Modem_communicaton_nur_einlesen(ByRef Antwortstring As String)
         Dim Bytereader(200) As Byte
-        Dim Erstbuffer As Text.Encoding = System.Text.Encoding.GetEncoding(1252)
+        Dim Windows1252 As Text.Encoding = System.Text.Encoding.GetEncoding(1252)
         ' The buffer takes the length of this filler string, not the declared 201 elements, so the
         ' filler must stay at least 67 bytes long for the read below. Positions the read does not
         ' fill keep the byte 97.
-        Bytereader = Erstbuffer.GetBytes("aaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaa")
+        Bytereader = Windows1252.GetBytes("aaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaa")
 
         Dim x2 As Structures.OVERLAPPED
         ReadFile(Structures.handlenumber_modem, Bytereader, 67, 0, x2)
@@ -56,7 +56,7 @@ Module Interface_Modem
 
         Dim i As Integer
 
-        Dim Erstbuffer As Text.Encoding = System.Text.Encoding.GetEncoding(1252)
+        Dim Windows1252 As Text.Encoding = System.Text.Encoding.GetEncoding(1252)
 
         ' Share mode 0 opens the port exclusively, and &H80 means no overlapped flag, so ReadFile
         ' blocks.
@@ -135,7 +135,7 @@ Module Interface_Modem
         Dim Antwortbuffer(200) As Byte
         ' This filler must be at least 87 bytes long, because the ReadFile below asks for 87 bytes
         ' into this array.
-        Antwortbuffer = Erstbuffer.GetBytes("aaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaa")
+        Antwortbuffer = Windows1252.GetBytes("aaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaa")
 
 
         ' The read returns when 87 bytes have arrived or after the 1000 ms set above. The
@@ -417,11 +417,11 @@ Module Interface_Modem
     Public Function read_cx_modem_comPort(ByVal handlenumber As IntPtr)
 
 
-        Dim area_to_read As Text.Encoding = System.Text.Encoding.GetEncoding(1252)
+        Dim Windows1252 As Text.Encoding = System.Text.Encoding.GetEncoding(1252)
         ' The filler lengths fix the array sizes. uartvalues_area must hold at least 79 bytes and
         ' dataloggervalues_area at least 770 bytes for the reads below.
-        Structures.uartvalues_area = area_to_read.GetBytes("aaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaa")
-        Structures.dataloggervalues_area = area_to_read.GetBytes("aaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaa")
+        Structures.uartvalues_area = Windows1252.GetBytes("aaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaa")
+        Structures.dataloggervalues_area = Windows1252.GetBytes("aaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaa")
 
         TransmitCommChar(handlenumber, Asc("!"))
 
@@ -431,8 +431,7 @@ Module Interface_Modem
         TransmitCommChar(handlenumber, Asc(" "))
         ' An "F" at index 55 marks the older controller generation, which sends a 63-byte block.
         ' Any other byte means the newer one, which sends 79 bytes.
-        If Structures.dataloggervalues_area(55) = Asc("F"c) And _
-            Structures.dataloggervalues_area(55) = Asc("F"c) Then
+        If Structures.dataloggervalues_area(55) = Asc("F"c) Then
             ReadFile(handlenumber, Structures.uartvalues_area, 63, 0, Nothing)
             Structures.neuer_Regler = False
 

@@ -18,7 +18,7 @@ Module Interface_command
     Declare Auto Function ReadFile Lib "kernel32.dll" (ByVal hFile As IntPtr, ByVal lpBuffer As Byte(), ByVal nNumberOfBytesToRead As Integer, ByRef lpNumberOfBytesRead As Integer, ByRef lpOverlapped As Structures.OVERLAPPED) As Boolean
     Declare Auto Function CloseHandle Lib "kernel32.dll" (ByVal hObject As IntPtr) As Boolean
     Declare Ansi Function TransmitCommChar Lib "kernel32.dll" _
-        (ByVal nCid As IntPtr, ByVal kuk As Byte) As Integer
+        (ByVal nCid As IntPtr, ByVal zeichen As Byte) As Integer
 
     Function command_cx_alt(ByVal comportname As String, ByVal command_to_send As String, ByVal value_old As Integer, ByVal value_new As Integer, ByVal switch As String, ByRef mistake As Integer) As Integer
 
@@ -431,23 +431,23 @@ break:
         Dim rs_pf_tf_16(1) As Byte
         Dim rs_pf_tf_18(1) As Byte
 
-        Dim ASCIIFooEncoding As Encoding
+        Dim Windows1252 As Encoding
 
-        ASCIIFooEncoding = Encoding.GetEncoding(1252)
+        Windows1252 = Encoding.GetEncoding(1252)
 
         ' GetBytes of a single character returns a one-byte array holding its code page 1252
         ' value, which replaces the two-byte array from the Dim. ReadFile later overwrites that
         ' byte with the echo.
-        poll_cx_0 = ASCIIFooEncoding.GetBytes(Chr(37))
-        poll_cx_1 = ASCIIFooEncoding.GetBytes(Chr(99))
-        poll_cx_2 = ASCIIFooEncoding.GetBytes(Chr(120))
-        poll_cx_3 = ASCIIFooEncoding.GetBytes(Chr(80))
-        poll_cx_4 = ASCIIFooEncoding.GetBytes(Chr(72))
-        poll_cx_5 = ASCIIFooEncoding.GetBytes(Chr(79))
-        poll_cx_6 = ASCIIFooEncoding.GetBytes(Chr(78))
-        poll_cx_7 = ASCIIFooEncoding.GetBytes(Chr(65))
-        poll_cx_8 = ASCIIFooEncoding.GetBytes(Chr(65))
-        poll_cx_9 = ASCIIFooEncoding.GetBytes(Chr(37))
+        poll_cx_0 = Windows1252.GetBytes(Chr(37))
+        poll_cx_1 = Windows1252.GetBytes(Chr(99))
+        poll_cx_2 = Windows1252.GetBytes(Chr(120))
+        poll_cx_3 = Windows1252.GetBytes(Chr(80))
+        poll_cx_4 = Windows1252.GetBytes(Chr(72))
+        poll_cx_5 = Windows1252.GetBytes(Chr(79))
+        poll_cx_6 = Windows1252.GetBytes(Chr(78))
+        poll_cx_7 = Windows1252.GetBytes(Chr(65))
+        poll_cx_8 = Windows1252.GetBytes(Chr(65))
+        poll_cx_9 = Windows1252.GetBytes(Chr(37))
 
 
         ' Share mode 0 opens the port exclusively and &H80 means normal attributes. The call fails

@@ -37,7 +37,7 @@ Module automatische_Comportsuche
     ''' TransmitCommChar sends one byte ahead of any pending output. Each device request below is a
     ''' single byte.
     ''' </summary>
-    Declare Function TransmitCommChar Lib "kernel32.dll" Alias "TransmitCommChar" (ByVal nCid As IntPtr, ByVal kuk As Byte) As Integer
+    Declare Function TransmitCommChar Lib "kernel32.dll" Alias "TransmitCommChar" (ByVal nCid As IntPtr, ByVal zeichen As Byte) As Integer
 
 
     ''' <summary>
@@ -206,7 +206,7 @@ Module automatische_Comportsuche
                 ' Only bytes 58 (high) and 59 (low) of the logger reply are used, as hex digits.
                 ' The uart uses bytes 1..3 as decimal digits, e.g. "123" gives 123. Byte 0 is not
                 ' used.
-                Dim versionsnnummer_vom_Datanlogger As Integer = Ascii_hex_dez_converter(0, 0, 0, 0, dataloggervalues_area(58), dataloggervalues_area(59))
+                Dim versionsnummer_vom_Datenlogger As Integer = Ascii_hex_dez_converter(0, 0, 0, 0, dataloggervalues_area(58), dataloggervalues_area(59))
                 Dim versionsnummer_von_uart As Integer = Ascii_dez_converter(0, 0, 0, uartvalues_area(1), uartvalues_area(2), uartvalues_area(3))
 
                 ' Diagnostic dump only. Debug.WriteLine calls are dropped from builds without
@@ -273,17 +273,17 @@ Module automatische_Comportsuche
 
 
                 Debug.WriteLine(" ")
-                Debug.WriteLine("versionsnnummer_vom_Datenlogger " & versionsnnummer_vom_Datanlogger)
+                Debug.WriteLine("versionsnnummer_vom_Datenlogger " & versionsnummer_vom_Datenlogger)
                 Debug.WriteLine("versionsnummer_von_uart " & versionsnummer_von_uart)
                 Debug.WriteLine(" ")
 
                 ' A silent uart leaves 'a' bytes, which convert to 0, so a port with no answer
                 ' fails here. Values 0 and 1 are never accepted.
-                If versionsnummer_von_uart > 1 And versionsnnummer_vom_Datanlogger > 1 Then
+                If versionsnummer_von_uart > 1 And versionsnummer_vom_Datenlogger > 1 Then
                     ' The comparison is numeric. The logger's hex text and the uart's decimal text
                     ' match when they denote the same value, and one device answering alone never
                     ' matches.
-                    If versionsnnummer_vom_Datanlogger = versionsnummer_von_uart Then
+                    If versionsnummer_vom_Datenlogger = versionsnummer_von_uart Then
                         ' regler gefunden
                         wahr_wenn_comport_gefunden = True
                         ' Closed before returning, so the port is free to be opened again after

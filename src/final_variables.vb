@@ -130,8 +130,8 @@ Module final_variables
 
       datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_common.load_ah, row_common.fullcur, final_common.load_ah_f)
 
-      ' act_day, fail_day, fail_week and fail_month are all derived from this copy, so it must be
-      ' set before the history section.
+      ' act_day, act_week, weeks_in_act_month and act_month are all derived from this copy, so it
+      ' must be set before the history section.
       final_common.number_of_days_f = row_common.number_of_days
 
       '''''''    Funktion für Seriennummer -----(aus Binärdaten)
@@ -521,7 +521,7 @@ Module final_variables
 
       '' Nummer der errechneten Woche (Week 1) 
 
-      Dim fail_day As Integer = (final_common.number_of_days_f - final_common.number_of_days_f Mod 7) / 7 Mod 4
+      Dim act_week As Integer = (final_common.number_of_days_f - final_common.number_of_days_f Mod 7) / 7 Mod 4
 
 
       '' Wochenwerte 
@@ -543,9 +543,9 @@ Module final_variables
       Dim row_week_soc(0 To 3) As Integer
 
       ' The week arrays use the same layout with four slots: slot 0 holds row_week_4, so a slot
-      ' number is a week number Mod 4. fail_day, computed above, is the number of completed weeks
-      ' Mod 4 and selects week table 1. Tables 2 to 4 read (fail_day + 3), (fail_day + 2) and
-      ' (fail_day + 1) Mod 4, walking backwards. Example: with 10 days, (10 - 3) / 7 = 1, so
+      ' number is a week number Mod 4. act_week, computed above, is the number of completed weeks
+      ' Mod 4 and selects week table 1. Tables 2 to 4 read (act_week + 3), (act_week + 2) and
+      ' (act_week + 1) Mod 4, walking backwards. Example: with 10 days, (10 - 3) / 7 = 1, so
       ' tables 1 to 4 read row_week_1, row_week_4, row_week_3 and row_week_2. With 30 days, 28 / 7
       ' = 4 and 4 Mod 4 = 0, so table 1 reads row_week_4.
       row_week_U_min(1) = row_week_1.U_min
@@ -598,99 +598,99 @@ Module final_variables
 
       '' --- Wochentabelle 1 --- 
 
-      datalogger_functions.voltage_data_calculation(row_week_U_min(fail_day), final_value_data.state__2, CX_TYPE, final_week_1.U_min_f)
+      datalogger_functions.voltage_data_calculation(row_week_U_min(act_week), final_value_data.state__2, CX_TYPE, final_week_1.U_min_f)
       gerundet.function_runden(final_week_1.U_min_f, final_week_1.U_min_gerundet_f, 1)
 
-      datalogger_functions.voltage_data_calculation(row_week_U_max(fail_day), final_value_data.state__2, CX_TYPE, final_week_1.U_max_f)
+      datalogger_functions.voltage_data_calculation(row_week_U_max(act_week), final_value_data.state__2, CX_TYPE, final_week_1.U_max_f)
       gerundet.function_runden(final_week_1.U_max_f, final_week_1.U_max_gerundet_f, 1)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_A_Hin(fail_day), row_common.fullcur, final_week_1.A_Hin_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_A_Hin(act_week), row_common.fullcur, final_week_1.A_Hin_f)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_A_Hout(fail_day), row_common.fullcur, final_week_1.A_Hout_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_A_Hout(act_week), row_common.fullcur, final_week_1.A_Hout_f)
 
-      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_Imaxload(fail_day), row_common.fullcur, final_week_1.Imaxload_f)
+      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_Imaxload(act_week), row_common.fullcur, final_week_1.Imaxload_f)
       gerundet.function_runden(final_week_1.Imaxload_f, final_week_1.Imaxload_gerundet_f, 1)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_A_Hover(fail_day), row_common.fullcur, final_week_1.A_Hover_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_A_Hover(act_week), row_common.fullcur, final_week_1.A_Hover_f)
 
-      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_Imaxmodul(fail_day), row_common.fullcur, final_week_1.Imaxmodul_f)
+      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_Imaxmodul(act_week), row_common.fullcur, final_week_1.Imaxmodul_f)
       gerundet.function_runden(final_week_1.Imaxmodul_f, final_week_1.Imaxmodul_gerundet_f, 1)
 
-      datalogger_functions.Soc_data_calculation(row_week_soc(fail_day), row_week_state_averange(fail_day), final_week_1.soc_morning_f, final_week_1.soc_evening_f)
+      datalogger_functions.Soc_data_calculation(row_week_soc(act_week), row_week_state_averange(act_week), final_week_1.soc_morning_f, final_week_1.soc_evening_f)
 
-      datalogger_functions.state_averange_data_calculation(row_week_state_averange(fail_day), final_week_1.load_switch_off_f, final_week_1.fullload_f, final_week_1.modul_overcurrent_f, final_week_1.overcurrent_f, final_week_1.overvoltage_f, final_week_1.overtemp_modul_f, final_week_1.overtemp_load_f)
+      datalogger_functions.state_averange_data_calculation(row_week_state_averange(act_week), final_week_1.load_switch_off_f, final_week_1.fullload_f, final_week_1.modul_overcurrent_f, final_week_1.overcurrent_f, final_week_1.overvoltage_f, final_week_1.overtemp_modul_f, final_week_1.overtemp_load_f)
 
       '' --- Wochentabelle 2 --- 
 
-      datalogger_functions.voltage_data_calculation(row_week_U_min((fail_day + 3) Mod 4), final_value_data.state__2, CX_TYPE, final_week_2.U_min_f)
+      datalogger_functions.voltage_data_calculation(row_week_U_min((act_week + 3) Mod 4), final_value_data.state__2, CX_TYPE, final_week_2.U_min_f)
       gerundet.function_runden(final_week_2.U_min_f, final_week_2.U_min_gerundet_f, 1)
 
-      datalogger_functions.voltage_data_calculation(row_week_U_max((fail_day + 3) Mod 4), final_value_data.state__2, CX_TYPE, final_week_2.U_max_f)
+      datalogger_functions.voltage_data_calculation(row_week_U_max((act_week + 3) Mod 4), final_value_data.state__2, CX_TYPE, final_week_2.U_max_f)
       gerundet.function_runden(final_week_2.U_max_f, final_week_2.U_max_gerundet_f, 1)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_A_Hin((fail_day + 3) Mod 4), row_common.fullcur, final_week_2.A_Hin_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_A_Hin((act_week + 3) Mod 4), row_common.fullcur, final_week_2.A_Hin_f)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_A_Hout((fail_day + 3) Mod 4), row_common.fullcur, final_week_2.A_Hout_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_A_Hout((act_week + 3) Mod 4), row_common.fullcur, final_week_2.A_Hout_f)
 
-      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_Imaxload((fail_day + 3) Mod 4), row_common.fullcur, final_week_2.Imaxload_f)
+      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_Imaxload((act_week + 3) Mod 4), row_common.fullcur, final_week_2.Imaxload_f)
       gerundet.function_runden(final_week_2.Imaxload_f, final_week_2.Imaxload_gerundet_f, 1)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_A_Hover((fail_day + 3) Mod 4), row_common.fullcur, final_week_2.A_Hover_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_A_Hover((act_week + 3) Mod 4), row_common.fullcur, final_week_2.A_Hover_f)
 
-      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_Imaxmodul((fail_day + 3) Mod 4), row_common.fullcur, final_week_2.Imaxmodul_f)
+      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_Imaxmodul((act_week + 3) Mod 4), row_common.fullcur, final_week_2.Imaxmodul_f)
       gerundet.function_runden(final_week_2.Imaxmodul_f, final_week_2.Imaxmodul_gerundet_f, 1)
 
-      datalogger_functions.Soc_data_calculation(row_week_soc((fail_day + 3) Mod 4), row_week_state_averange((fail_day + 3) Mod 4), final_week_2.soc_morning_f, final_week_2.soc_evening_f)
+      datalogger_functions.Soc_data_calculation(row_week_soc((act_week + 3) Mod 4), row_week_state_averange((act_week + 3) Mod 4), final_week_2.soc_morning_f, final_week_2.soc_evening_f)
 
-      datalogger_functions.state_averange_data_calculation(row_week_state_averange((fail_day + 3) Mod 4), final_week_2.load_switch_off_f, final_week_2.fullload_f, final_week_2.modul_overcurrent_f, final_week_2.overcurrent_f, final_week_2.overvoltage_f, final_week_2.overtemp_modul_f, final_week_2.overtemp_load_f)
+      datalogger_functions.state_averange_data_calculation(row_week_state_averange((act_week + 3) Mod 4), final_week_2.load_switch_off_f, final_week_2.fullload_f, final_week_2.modul_overcurrent_f, final_week_2.overcurrent_f, final_week_2.overvoltage_f, final_week_2.overtemp_modul_f, final_week_2.overtemp_load_f)
 
       '' --- Wochentabelle 3 --- 
 
-      datalogger_functions.voltage_data_calculation(row_week_U_min((fail_day + 2) Mod 4), final_value_data.state__2, CX_TYPE, final_week_3.U_min_f)
+      datalogger_functions.voltage_data_calculation(row_week_U_min((act_week + 2) Mod 4), final_value_data.state__2, CX_TYPE, final_week_3.U_min_f)
       gerundet.function_runden(final_week_3.U_min_f, final_week_3.U_min_gerundet_f, 1)
 
-      datalogger_functions.voltage_data_calculation(row_week_U_max((fail_day + 2) Mod 4), final_value_data.state__2, CX_TYPE, final_week_3.U_max_f)
+      datalogger_functions.voltage_data_calculation(row_week_U_max((act_week + 2) Mod 4), final_value_data.state__2, CX_TYPE, final_week_3.U_max_f)
       gerundet.function_runden(final_week_3.U_max_f, final_week_3.U_max_gerundet_f, 1)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_A_Hin((fail_day + 2) Mod 4), row_common.fullcur, final_week_3.A_Hin_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_A_Hin((act_week + 2) Mod 4), row_common.fullcur, final_week_3.A_Hin_f)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_A_Hout((fail_day + 2) Mod 4), row_common.fullcur, final_week_3.A_Hout_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_A_Hout((act_week + 2) Mod 4), row_common.fullcur, final_week_3.A_Hout_f)
 
-      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_Imaxload((fail_day + 2) Mod 4), row_common.fullcur, final_week_3.Imaxload_f)
+      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_Imaxload((act_week + 2) Mod 4), row_common.fullcur, final_week_3.Imaxload_f)
       gerundet.function_runden(final_week_3.Imaxload_f, final_week_3.Imaxload_gerundet_f, 1)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_A_Hover((fail_day + 2) Mod 4), row_common.fullcur, final_week_3.A_Hover_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_A_Hover((act_week + 2) Mod 4), row_common.fullcur, final_week_3.A_Hover_f)
 
-      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_Imaxmodul((fail_day + 2) Mod 4), row_common.fullcur, final_week_3.Imaxmodul_f)
+      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_Imaxmodul((act_week + 2) Mod 4), row_common.fullcur, final_week_3.Imaxmodul_f)
       gerundet.function_runden(final_week_3.Imaxmodul_f, final_week_3.Imaxmodul_gerundet_f, 1)
 
-      datalogger_functions.Soc_data_calculation(row_week_soc((fail_day + 2) Mod 4), row_week_state_averange((fail_day + 2) Mod 4), final_week_3.soc_morning_f, final_week_3.soc_evening_f)
+      datalogger_functions.Soc_data_calculation(row_week_soc((act_week + 2) Mod 4), row_week_state_averange((act_week + 2) Mod 4), final_week_3.soc_morning_f, final_week_3.soc_evening_f)
 
-      datalogger_functions.state_averange_data_calculation(row_week_state_averange((fail_day + 2) Mod 4), final_week_3.load_switch_off_f, final_week_3.fullload_f, final_week_3.modul_overcurrent_f, final_week_3.overcurrent_f, final_week_3.overvoltage_f, final_week_3.overtemp_modul_f, final_week_3.overtemp_load_f)
+      datalogger_functions.state_averange_data_calculation(row_week_state_averange((act_week + 2) Mod 4), final_week_3.load_switch_off_f, final_week_3.fullload_f, final_week_3.modul_overcurrent_f, final_week_3.overcurrent_f, final_week_3.overvoltage_f, final_week_3.overtemp_modul_f, final_week_3.overtemp_load_f)
 
       '' --- Wochentabelle 4 --- 
 
-      datalogger_functions.voltage_data_calculation(row_week_U_min((fail_day + 1) Mod 4), final_value_data.state__2, CX_TYPE, final_week_4.U_min_f)
+      datalogger_functions.voltage_data_calculation(row_week_U_min((act_week + 1) Mod 4), final_value_data.state__2, CX_TYPE, final_week_4.U_min_f)
       gerundet.function_runden(final_week_4.U_min_f, final_week_4.U_min_gerundet_f, 1)
 
-      datalogger_functions.voltage_data_calculation(row_week_U_max((fail_day + 1) Mod 4), final_value_data.state__2, CX_TYPE, final_week_4.U_max_f)
+      datalogger_functions.voltage_data_calculation(row_week_U_max((act_week + 1) Mod 4), final_value_data.state__2, CX_TYPE, final_week_4.U_max_f)
       gerundet.function_runden(final_week_4.U_max_f, final_week_4.U_max_gerundet_f, 1)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_A_Hin((fail_day + 1) Mod 4), row_common.fullcur, final_week_4.A_Hin_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_A_Hin((act_week + 1) Mod 4), row_common.fullcur, final_week_4.A_Hin_f)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_A_Hout((fail_day + 1) Mod 4), row_common.fullcur, final_week_4.A_Hout_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_A_Hout((act_week + 1) Mod 4), row_common.fullcur, final_week_4.A_Hout_f)
 
-      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_Imaxload((fail_day + 1) Mod 4), row_common.fullcur, final_week_4.Imaxload_f)
+      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_Imaxload((act_week + 1) Mod 4), row_common.fullcur, final_week_4.Imaxload_f)
       gerundet.function_runden(final_week_4.Imaxload_f, final_week_4.Imaxload_gerundet_f, 1)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_A_Hover((fail_day + 1) Mod 4), row_common.fullcur, final_week_4.A_Hover_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_A_Hover((act_week + 1) Mod 4), row_common.fullcur, final_week_4.A_Hover_f)
 
-      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_Imaxmodul((fail_day + 1) Mod 4), row_common.fullcur, final_week_4.Imaxmodul_f)
+      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_week_Imaxmodul((act_week + 1) Mod 4), row_common.fullcur, final_week_4.Imaxmodul_f)
       gerundet.function_runden(final_week_4.Imaxmodul_f, final_week_4.Imaxmodul_gerundet_f, 1)
 
-      datalogger_functions.Soc_data_calculation(row_week_soc((fail_day + 1) Mod 4), row_week_state_averange((fail_day + 1) Mod 4), final_week_4.soc_morning_f, final_week_4.soc_evening_f)
+      datalogger_functions.Soc_data_calculation(row_week_soc((act_week + 1) Mod 4), row_week_state_averange((act_week + 1) Mod 4), final_week_4.soc_morning_f, final_week_4.soc_evening_f)
 
-      datalogger_functions.state_averange_data_calculation(row_week_state_averange((fail_day + 1) Mod 4), final_week_4.load_switch_off_f, final_week_4.fullload_f, final_week_4.modul_overcurrent_f, final_week_4.overcurrent_f, final_week_4.overvoltage_f, final_week_4.overtemp_modul_f, final_week_4.overtemp_load_f)
+      datalogger_functions.state_averange_data_calculation(row_week_state_averange((act_week + 1) Mod 4), final_week_4.load_switch_off_f, final_week_4.fullload_f, final_week_4.modul_overcurrent_f, final_week_4.overcurrent_f, final_week_4.overvoltage_f, final_week_4.overtemp_modul_f, final_week_4.overtemp_load_f)
 
       '' Funktion für Monatswerte (aus Binärdaten)
 
@@ -699,16 +699,16 @@ Module final_variables
       ' Mod binds tighter than the minus. The numerator is therefore the day count rounded down to
       ' a multiple of 7, and the "/" division is exact even though it yields a Double that is then
       ' converted to Integer. number_of_weeks on the line above is the count of completed weeks,
-      ' and fail_week is that count Mod 4, the same value as fail_day. Example: 200 days gives 200
-      ' Mod 7 = 4, (200 - 4) / 7 = 28 weeks, and 28 Mod 4 = 0.
-      Dim fail_week As Integer = (final_common.number_of_days_f - final_common.number_of_days_f Mod 7) / 7 Mod 4
+      ' and weeks_in_act_month is that count Mod 4, the same value as act_week. Example: 200 days
+      ' gives 200 Mod 7 = 4, (200 - 4) / 7 = 28 weeks, and 28 Mod 4 = 0.
+      Dim weeks_in_act_month As Integer = (final_common.number_of_days_f - final_common.number_of_days_f Mod 7) / 7 Mod 4
 
       ' A month slot here is a block of four completed weeks, that is 28 days. The slot moves
-      ' every 28 days and wraps after 12 blocks, which is 336 days. Subtracting fail_week first
-      ' makes the division by 4 exact. Example: 200 days gives 28 weeks, and (28 - 0) / 4 = 7, 7
-      ' Mod 12 = 7, so month table 1 reads row_month_7. With 10 days, (1 - 1) / 4 = 0, which is
-      ' slot 0 and holds row_month_12.
-      Dim fail_month As Integer = (number_of_weeks - fail_week) / 4 Mod 12
+      ' every 28 days and wraps after 12 blocks, which is 336 days. Subtracting weeks_in_act_month
+      ' first makes the division by 4 exact. Example: 200 days gives 28 weeks, and (28 - 0) / 4 =
+      ' 7, 7 Mod 12 = 7, so month table 1 reads row_month_7. With 10 days, (1 - 1) / 4 = 0, which
+      ' is slot 0 and holds row_month_12.
+      Dim act_month As Integer = (number_of_weeks - weeks_in_act_month) / 4 Mod 12
 
       Dim row_month_U_min(0 To 11) As Integer
 
@@ -729,8 +729,8 @@ Module final_variables
       Dim row_month_state_averange(0 To 11) As Integer
 
       ' Slot 0 holds row_month_12, so a slot number is a month number Mod 12. Table 1 reads slot
-      ' fail_month. Tables 2 to 12 each step back one slot, using (fail_month + 11) down to
-      ' (fail_month + 1) Mod 12. Example: with fail_month 7, table 1 reads row_month_7, table 8
+      ' act_month. Tables 2 to 12 each step back one slot, using (act_month + 11) down to
+      ' (act_month + 1) Mod 12. Example: with act_month 7, table 1 reads row_month_7, table 8
       ' reads slot 0 (row_month_12) and table 12 reads row_month_8.
       row_month_U_min(1) = row_month_1.U_min
       row_month_U_min(2) = row_month_2.U_min
@@ -851,291 +851,291 @@ Module final_variables
 
       '' --- Monatstabelle 1 --- 
 
-      datalogger_functions.voltage_data_calculation(row_month_U_min(fail_month), final_value_data.state__2, CX_TYPE, final_month_1.U_min_f)
+      datalogger_functions.voltage_data_calculation(row_month_U_min(act_month), final_value_data.state__2, CX_TYPE, final_month_1.U_min_f)
       gerundet.function_runden(final_month_1.U_min_f, final_month_1.U_min_gerundet_f, 1)
 
-      datalogger_functions.voltage_data_calculation(row_month_U_max(fail_month), final_value_data.state__2, CX_TYPE, final_month_1.U_max_f)
+      datalogger_functions.voltage_data_calculation(row_month_U_max(act_month), final_value_data.state__2, CX_TYPE, final_month_1.U_max_f)
       gerundet.function_runden(final_month_1.U_max_f, final_month_1.U_max_gerundet_f, 1)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hin(fail_month), row_common.fullcur, final_month_1.A_Hin_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hin(act_month), row_common.fullcur, final_month_1.A_Hin_f)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hout(fail_month), row_common.fullcur, final_month_1.A_Hout_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hout(act_month), row_common.fullcur, final_month_1.A_Hout_f)
 
-      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxload(fail_month), row_common.fullcur, final_month_1.Imaxload_f)
+      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxload(act_month), row_common.fullcur, final_month_1.Imaxload_f)
       gerundet.function_runden(final_month_1.Imaxload_f, final_month_1.Imaxload_gerundet_f, 1)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hover(fail_month), row_common.fullcur, final_month_1.A_Hover_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hover(act_month), row_common.fullcur, final_month_1.A_Hover_f)
 
-      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxmodul(fail_month), row_common.fullcur, final_month_1.Imaxmodul_f)
+      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxmodul(act_month), row_common.fullcur, final_month_1.Imaxmodul_f)
       gerundet.function_runden(final_month_1.Imaxmodul_f, final_month_1.Imaxmodul_gerundet_f, 1)
 
-      datalogger_functions.Soc_data_calculation(row_month_soc(fail_month), row_month_state_averange(fail_month), final_month_1.soc_morning_f, final_month_1.soc_evening_f)
+      datalogger_functions.Soc_data_calculation(row_month_soc(act_month), row_month_state_averange(act_month), final_month_1.soc_morning_f, final_month_1.soc_evening_f)
 
-      datalogger_functions.state_averange_data_calculation(row_month_state_averange(fail_month), final_month_1.load_switch_off_f, final_month_1.fullload_f, final_month_1.modul_overcurrent_f, final_month_1.overcurrent_f, final_month_1.overvoltage_f, final_month_1.overtemp_modul_f, final_month_1.overtemp_load_f)
+      datalogger_functions.state_averange_data_calculation(row_month_state_averange(act_month), final_month_1.load_switch_off_f, final_month_1.fullload_f, final_month_1.modul_overcurrent_f, final_month_1.overcurrent_f, final_month_1.overvoltage_f, final_month_1.overtemp_modul_f, final_month_1.overtemp_load_f)
 
       '' --- Monatstabelle 2 --- 
 
-      datalogger_functions.voltage_data_calculation(row_month_U_min((fail_month + 11) Mod 12), final_value_data.state__2, CX_TYPE, final_month_2.U_min_f)
+      datalogger_functions.voltage_data_calculation(row_month_U_min((act_month + 11) Mod 12), final_value_data.state__2, CX_TYPE, final_month_2.U_min_f)
       gerundet.function_runden(final_month_2.U_min_f, final_month_2.U_min_gerundet_f, 1)
 
-      datalogger_functions.voltage_data_calculation(row_month_U_max((fail_month + 11) Mod 12), final_value_data.state__2, CX_TYPE, final_month_2.U_max_f)
+      datalogger_functions.voltage_data_calculation(row_month_U_max((act_month + 11) Mod 12), final_value_data.state__2, CX_TYPE, final_month_2.U_max_f)
       gerundet.function_runden(final_month_2.U_max_f, final_month_2.U_max_gerundet_f, 1)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hin((fail_month + 11) Mod 12), row_common.fullcur, final_month_2.A_Hin_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hin((act_month + 11) Mod 12), row_common.fullcur, final_month_2.A_Hin_f)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hout((fail_month + 11) Mod 12), row_common.fullcur, final_month_2.A_Hout_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hout((act_month + 11) Mod 12), row_common.fullcur, final_month_2.A_Hout_f)
 
-      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxload((fail_month + 11) Mod 12), row_common.fullcur, final_month_2.Imaxload_f)
+      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxload((act_month + 11) Mod 12), row_common.fullcur, final_month_2.Imaxload_f)
       gerundet.function_runden(final_month_2.Imaxload_f, final_month_2.Imaxload_gerundet_f, 1)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hover((fail_month + 11) Mod 12), row_common.fullcur, final_month_2.A_Hover_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hover((act_month + 11) Mod 12), row_common.fullcur, final_month_2.A_Hover_f)
 
-      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxmodul((fail_month + 11) Mod 12), row_common.fullcur, final_month_2.Imaxmodul_f)
+      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxmodul((act_month + 11) Mod 12), row_common.fullcur, final_month_2.Imaxmodul_f)
       gerundet.function_runden(final_month_2.Imaxmodul_f, final_month_2.Imaxmodul_gerundet_f, 1)
 
-      datalogger_functions.Soc_data_calculation(row_month_soc((fail_month + 11) Mod 12), row_month_state_averange((fail_month + 11) Mod 12), final_month_2.soc_morning_f, final_month_2.soc_evening_f)
+      datalogger_functions.Soc_data_calculation(row_month_soc((act_month + 11) Mod 12), row_month_state_averange((act_month + 11) Mod 12), final_month_2.soc_morning_f, final_month_2.soc_evening_f)
 
-      datalogger_functions.state_averange_data_calculation(row_month_state_averange((fail_month + 11) Mod 12), final_month_2.load_switch_off_f, final_month_2.fullload_f, final_month_2.modul_overcurrent_f, final_month_2.overcurrent_f, final_month_2.overvoltage_f, final_month_2.overtemp_modul_f, final_month_2.overtemp_load_f)
+      datalogger_functions.state_averange_data_calculation(row_month_state_averange((act_month + 11) Mod 12), final_month_2.load_switch_off_f, final_month_2.fullload_f, final_month_2.modul_overcurrent_f, final_month_2.overcurrent_f, final_month_2.overvoltage_f, final_month_2.overtemp_modul_f, final_month_2.overtemp_load_f)
 
       '' --- Monatstabelle 3 --- 
 
-      datalogger_functions.voltage_data_calculation(row_month_U_min((fail_month + 10) Mod 12), final_value_data.state__2, CX_TYPE, final_month_3.U_min_f)
+      datalogger_functions.voltage_data_calculation(row_month_U_min((act_month + 10) Mod 12), final_value_data.state__2, CX_TYPE, final_month_3.U_min_f)
       gerundet.function_runden(final_month_3.U_min_f, final_month_3.U_min_gerundet_f, 1)
 
-      datalogger_functions.voltage_data_calculation(row_month_U_max((fail_month + 10) Mod 12), final_value_data.state__2, CX_TYPE, final_month_3.U_max_f)
+      datalogger_functions.voltage_data_calculation(row_month_U_max((act_month + 10) Mod 12), final_value_data.state__2, CX_TYPE, final_month_3.U_max_f)
       gerundet.function_runden(final_month_3.U_max_f, final_month_3.U_max_gerundet_f, 1)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hin((fail_month + 10) Mod 12), row_common.fullcur, final_month_3.A_Hin_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hin((act_month + 10) Mod 12), row_common.fullcur, final_month_3.A_Hin_f)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hout((fail_month + 10) Mod 12), row_common.fullcur, final_month_3.A_Hout_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hout((act_month + 10) Mod 12), row_common.fullcur, final_month_3.A_Hout_f)
 
-      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxload((fail_month + 10) Mod 12), row_common.fullcur, final_month_3.Imaxload_f)
+      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxload((act_month + 10) Mod 12), row_common.fullcur, final_month_3.Imaxload_f)
       gerundet.function_runden(final_month_3.Imaxload_f, final_month_3.Imaxload_gerundet_f, 1)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hover((fail_month + 10) Mod 12), row_common.fullcur, final_month_3.A_Hover_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hover((act_month + 10) Mod 12), row_common.fullcur, final_month_3.A_Hover_f)
 
-      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxmodul((fail_month + 10) Mod 12), row_common.fullcur, final_month_3.Imaxmodul_f)
+      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxmodul((act_month + 10) Mod 12), row_common.fullcur, final_month_3.Imaxmodul_f)
       gerundet.function_runden(final_month_3.Imaxmodul_f, final_month_3.Imaxmodul_gerundet_f, 1)
 
-      datalogger_functions.Soc_data_calculation(row_month_soc((fail_month + 10) Mod 12), row_month_state_averange((fail_month + 10) Mod 12), final_month_3.soc_morning_f, final_month_3.soc_evening_f)
+      datalogger_functions.Soc_data_calculation(row_month_soc((act_month + 10) Mod 12), row_month_state_averange((act_month + 10) Mod 12), final_month_3.soc_morning_f, final_month_3.soc_evening_f)
 
-      datalogger_functions.state_averange_data_calculation(row_month_state_averange((fail_month + 10) Mod 12), final_month_3.load_switch_off_f, final_month_3.fullload_f, final_month_3.modul_overcurrent_f, final_month_3.overcurrent_f, final_month_3.overvoltage_f, final_month_3.overtemp_modul_f, final_month_3.overtemp_load_f)
+      datalogger_functions.state_averange_data_calculation(row_month_state_averange((act_month + 10) Mod 12), final_month_3.load_switch_off_f, final_month_3.fullload_f, final_month_3.modul_overcurrent_f, final_month_3.overcurrent_f, final_month_3.overvoltage_f, final_month_3.overtemp_modul_f, final_month_3.overtemp_load_f)
 
       '' --- Monatstabelle 4 --- 
 
-      datalogger_functions.voltage_data_calculation(row_month_U_min((fail_month + 9) Mod 12), final_value_data.state__2, CX_TYPE, final_month_4.U_min_f)
+      datalogger_functions.voltage_data_calculation(row_month_U_min((act_month + 9) Mod 12), final_value_data.state__2, CX_TYPE, final_month_4.U_min_f)
       gerundet.function_runden(final_month_4.U_min_f, final_month_4.U_min_gerundet_f, 1)
 
-      datalogger_functions.voltage_data_calculation(row_month_U_max((fail_month + 9) Mod 12), final_value_data.state__2, CX_TYPE, final_month_4.U_max_f)
+      datalogger_functions.voltage_data_calculation(row_month_U_max((act_month + 9) Mod 12), final_value_data.state__2, CX_TYPE, final_month_4.U_max_f)
       gerundet.function_runden(final_month_4.U_max_f, final_month_4.U_max_gerundet_f, 1)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hin((fail_month + 9) Mod 12), row_common.fullcur, final_month_4.A_Hin_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hin((act_month + 9) Mod 12), row_common.fullcur, final_month_4.A_Hin_f)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hout((fail_month + 9) Mod 12), row_common.fullcur, final_month_4.A_Hout_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hout((act_month + 9) Mod 12), row_common.fullcur, final_month_4.A_Hout_f)
 
-      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxload((fail_month + 9) Mod 12), row_common.fullcur, final_month_4.Imaxload_f)
+      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxload((act_month + 9) Mod 12), row_common.fullcur, final_month_4.Imaxload_f)
       gerundet.function_runden(final_month_4.Imaxload_f, final_month_4.Imaxload_gerundet_f, 1)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hover((fail_month + 9) Mod 12), row_common.fullcur, final_month_4.A_Hover_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hover((act_month + 9) Mod 12), row_common.fullcur, final_month_4.A_Hover_f)
 
-      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxmodul((fail_month + 9) Mod 12), row_common.fullcur, final_month_4.Imaxmodul_f)
+      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxmodul((act_month + 9) Mod 12), row_common.fullcur, final_month_4.Imaxmodul_f)
       gerundet.function_runden(final_month_4.Imaxmodul_f, final_month_4.Imaxmodul_gerundet_f, 1)
 
-      datalogger_functions.Soc_data_calculation(row_month_soc((fail_month + 9) Mod 12), row_month_state_averange((fail_month + 9) Mod 12), final_month_4.soc_morning_f, final_month_4.soc_evening_f)
+      datalogger_functions.Soc_data_calculation(row_month_soc((act_month + 9) Mod 12), row_month_state_averange((act_month + 9) Mod 12), final_month_4.soc_morning_f, final_month_4.soc_evening_f)
 
-      datalogger_functions.state_averange_data_calculation(row_month_state_averange((fail_month + 9) Mod 12), final_month_4.load_switch_off_f, final_month_4.fullload_f, final_month_4.modul_overcurrent_f, final_month_4.overcurrent_f, final_month_4.overvoltage_f, final_month_4.overtemp_modul_f, final_month_4.overtemp_load_f)
+      datalogger_functions.state_averange_data_calculation(row_month_state_averange((act_month + 9) Mod 12), final_month_4.load_switch_off_f, final_month_4.fullload_f, final_month_4.modul_overcurrent_f, final_month_4.overcurrent_f, final_month_4.overvoltage_f, final_month_4.overtemp_modul_f, final_month_4.overtemp_load_f)
 
       '' --- Monatstabelle 5 --- 
 
-      datalogger_functions.voltage_data_calculation(row_month_U_min((fail_month + 8) Mod 12), final_value_data.state__2, CX_TYPE, final_month_5.U_min_f)
+      datalogger_functions.voltage_data_calculation(row_month_U_min((act_month + 8) Mod 12), final_value_data.state__2, CX_TYPE, final_month_5.U_min_f)
       gerundet.function_runden(final_month_5.U_min_f, final_month_5.U_min_gerundet_f, 1)
 
-      datalogger_functions.voltage_data_calculation(row_month_U_max((fail_month + 8) Mod 12), final_value_data.state__2, CX_TYPE, final_month_5.U_max_f)
+      datalogger_functions.voltage_data_calculation(row_month_U_max((act_month + 8) Mod 12), final_value_data.state__2, CX_TYPE, final_month_5.U_max_f)
       gerundet.function_runden(final_month_5.U_max_f, final_month_5.U_max_gerundet_f, 1)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hin((fail_month + 8) Mod 12), row_common.fullcur, final_month_5.A_Hin_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hin((act_month + 8) Mod 12), row_common.fullcur, final_month_5.A_Hin_f)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hout((fail_month + 8) Mod 12), row_common.fullcur, final_month_5.A_Hout_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hout((act_month + 8) Mod 12), row_common.fullcur, final_month_5.A_Hout_f)
 
-      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxload((fail_month + 8) Mod 12), row_common.fullcur, final_month_5.Imaxload_f)
+      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxload((act_month + 8) Mod 12), row_common.fullcur, final_month_5.Imaxload_f)
       gerundet.function_runden(final_month_5.Imaxload_f, final_month_5.Imaxload_gerundet_f, 1)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hover((fail_month + 8) Mod 12), row_common.fullcur, final_month_5.A_Hover_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hover((act_month + 8) Mod 12), row_common.fullcur, final_month_5.A_Hover_f)
 
-      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxmodul((fail_month + 8) Mod 12), row_common.fullcur, final_month_5.Imaxmodul_f)
+      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxmodul((act_month + 8) Mod 12), row_common.fullcur, final_month_5.Imaxmodul_f)
       gerundet.function_runden(final_month_5.Imaxmodul_f, final_month_5.Imaxmodul_gerundet_f, 1)
 
-      datalogger_functions.Soc_data_calculation(row_month_soc((fail_month + 8) Mod 12), row_month_state_averange((fail_month + 8) Mod 12), final_month_5.soc_morning_f, final_month_5.soc_evening_f)
+      datalogger_functions.Soc_data_calculation(row_month_soc((act_month + 8) Mod 12), row_month_state_averange((act_month + 8) Mod 12), final_month_5.soc_morning_f, final_month_5.soc_evening_f)
 
-      datalogger_functions.state_averange_data_calculation(row_month_state_averange((fail_month + 8) Mod 12), final_month_5.load_switch_off_f, final_month_5.fullload_f, final_month_5.modul_overcurrent_f, final_month_5.overcurrent_f, final_month_5.overvoltage_f, final_month_5.overtemp_modul_f, final_month_5.overtemp_load_f)
+      datalogger_functions.state_averange_data_calculation(row_month_state_averange((act_month + 8) Mod 12), final_month_5.load_switch_off_f, final_month_5.fullload_f, final_month_5.modul_overcurrent_f, final_month_5.overcurrent_f, final_month_5.overvoltage_f, final_month_5.overtemp_modul_f, final_month_5.overtemp_load_f)
 
       '' --- Monatstabelle 6 --- 
 
-      datalogger_functions.voltage_data_calculation(row_month_U_min((fail_month + 7) Mod 12), final_value_data.state__2, CX_TYPE, final_month_6.U_min_f)
+      datalogger_functions.voltage_data_calculation(row_month_U_min((act_month + 7) Mod 12), final_value_data.state__2, CX_TYPE, final_month_6.U_min_f)
       gerundet.function_runden(final_month_6.U_min_f, final_month_6.U_min_gerundet_f, 1)
 
-      datalogger_functions.voltage_data_calculation(row_month_U_max((fail_month + 7) Mod 12), final_value_data.state__2, CX_TYPE, final_month_6.U_max_f)
+      datalogger_functions.voltage_data_calculation(row_month_U_max((act_month + 7) Mod 12), final_value_data.state__2, CX_TYPE, final_month_6.U_max_f)
       gerundet.function_runden(final_month_6.U_max_f, final_month_6.U_max_gerundet_f, 1)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hin((fail_month + 7) Mod 12), row_common.fullcur, final_month_6.A_Hin_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hin((act_month + 7) Mod 12), row_common.fullcur, final_month_6.A_Hin_f)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hout((fail_month + 7) Mod 12), row_common.fullcur, final_month_6.A_Hout_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hout((act_month + 7) Mod 12), row_common.fullcur, final_month_6.A_Hout_f)
 
-      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxload((fail_month + 7) Mod 12), row_common.fullcur, final_month_6.Imaxload_f)
+      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxload((act_month + 7) Mod 12), row_common.fullcur, final_month_6.Imaxload_f)
       gerundet.function_runden(final_month_6.Imaxload_f, final_month_6.Imaxload_gerundet_f, 1)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hover((fail_month + 7) Mod 12), row_common.fullcur, final_month_6.A_Hover_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hover((act_month + 7) Mod 12), row_common.fullcur, final_month_6.A_Hover_f)
 
-      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxmodul((fail_month + 7) Mod 12), row_common.fullcur, final_month_6.Imaxmodul_f)
+      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxmodul((act_month + 7) Mod 12), row_common.fullcur, final_month_6.Imaxmodul_f)
       gerundet.function_runden(final_month_6.Imaxmodul_f, final_month_6.Imaxmodul_gerundet_f, 1)
 
-      datalogger_functions.Soc_data_calculation(row_month_soc((fail_month + 7) Mod 12), row_month_state_averange((fail_month + 7) Mod 12), final_month_6.soc_morning_f, final_month_6.soc_evening_f)
+      datalogger_functions.Soc_data_calculation(row_month_soc((act_month + 7) Mod 12), row_month_state_averange((act_month + 7) Mod 12), final_month_6.soc_morning_f, final_month_6.soc_evening_f)
 
-      datalogger_functions.state_averange_data_calculation(row_month_state_averange((fail_month + 7) Mod 12), final_month_6.load_switch_off_f, final_month_6.fullload_f, final_month_6.modul_overcurrent_f, final_month_6.overcurrent_f, final_month_6.overvoltage_f, final_month_6.overtemp_modul_f, final_month_6.overtemp_load_f)
+      datalogger_functions.state_averange_data_calculation(row_month_state_averange((act_month + 7) Mod 12), final_month_6.load_switch_off_f, final_month_6.fullload_f, final_month_6.modul_overcurrent_f, final_month_6.overcurrent_f, final_month_6.overvoltage_f, final_month_6.overtemp_modul_f, final_month_6.overtemp_load_f)
 
       '' --- Monatstabelle 7 --- 
 
-      datalogger_functions.voltage_data_calculation(row_month_U_min((fail_month + 6) Mod 12), final_value_data.state__2, CX_TYPE, final_month_7.U_min_f)
+      datalogger_functions.voltage_data_calculation(row_month_U_min((act_month + 6) Mod 12), final_value_data.state__2, CX_TYPE, final_month_7.U_min_f)
       gerundet.function_runden(final_month_7.U_min_f, final_month_7.U_min_gerundet_f, 1)
 
-      datalogger_functions.voltage_data_calculation(row_month_U_max((fail_month + 6) Mod 12), final_value_data.state__2, CX_TYPE, final_month_7.U_max_f)
+      datalogger_functions.voltage_data_calculation(row_month_U_max((act_month + 6) Mod 12), final_value_data.state__2, CX_TYPE, final_month_7.U_max_f)
       gerundet.function_runden(final_month_7.U_max_f, final_month_7.U_max_gerundet_f, 1)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hin((fail_month + 6) Mod 12), row_common.fullcur, final_month_7.A_Hin_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hin((act_month + 6) Mod 12), row_common.fullcur, final_month_7.A_Hin_f)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hout((fail_month + 6) Mod 12), row_common.fullcur, final_month_7.A_Hout_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hout((act_month + 6) Mod 12), row_common.fullcur, final_month_7.A_Hout_f)
 
-      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxload((fail_month + 6) Mod 12), row_common.fullcur, final_month_7.Imaxload_f)
+      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxload((act_month + 6) Mod 12), row_common.fullcur, final_month_7.Imaxload_f)
       gerundet.function_runden(final_month_7.Imaxload_f, final_month_7.Imaxload_gerundet_f, 1)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hover((fail_month + 6) Mod 12), row_common.fullcur, final_month_7.A_Hover_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hover((act_month + 6) Mod 12), row_common.fullcur, final_month_7.A_Hover_f)
 
-      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxmodul((fail_month + 6) Mod 12), row_common.fullcur, final_month_7.Imaxmodul_f)
+      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxmodul((act_month + 6) Mod 12), row_common.fullcur, final_month_7.Imaxmodul_f)
       gerundet.function_runden(final_month_7.Imaxmodul_f, final_month_7.Imaxmodul_gerundet_f, 1)
 
-      datalogger_functions.Soc_data_calculation(row_month_soc((fail_month + 6) Mod 12), row_month_state_averange((fail_month + 6) Mod 12), final_month_7.soc_morning_f, final_month_7.soc_evening_f)
+      datalogger_functions.Soc_data_calculation(row_month_soc((act_month + 6) Mod 12), row_month_state_averange((act_month + 6) Mod 12), final_month_7.soc_morning_f, final_month_7.soc_evening_f)
 
-      datalogger_functions.state_averange_data_calculation(row_month_state_averange((fail_month + 6) Mod 12), final_month_7.load_switch_off_f, final_month_7.fullload_f, final_month_7.modul_overcurrent_f, final_month_7.overcurrent_f, final_month_7.overvoltage_f, final_month_7.overtemp_modul_f, final_month_7.overtemp_load_f)
+      datalogger_functions.state_averange_data_calculation(row_month_state_averange((act_month + 6) Mod 12), final_month_7.load_switch_off_f, final_month_7.fullload_f, final_month_7.modul_overcurrent_f, final_month_7.overcurrent_f, final_month_7.overvoltage_f, final_month_7.overtemp_modul_f, final_month_7.overtemp_load_f)
 
       '' --- Monatstabelle 8 --- 
 
-      datalogger_functions.voltage_data_calculation(row_month_U_min((fail_month + 5) Mod 12), final_value_data.state__2, CX_TYPE, final_month_8.U_min_f)
+      datalogger_functions.voltage_data_calculation(row_month_U_min((act_month + 5) Mod 12), final_value_data.state__2, CX_TYPE, final_month_8.U_min_f)
       gerundet.function_runden(final_month_8.U_min_f, final_month_8.U_min_gerundet_f, 1)
 
-      datalogger_functions.voltage_data_calculation(row_month_U_max((fail_month + 5) Mod 12), final_value_data.state__2, CX_TYPE, final_month_8.U_max_f)
+      datalogger_functions.voltage_data_calculation(row_month_U_max((act_month + 5) Mod 12), final_value_data.state__2, CX_TYPE, final_month_8.U_max_f)
       gerundet.function_runden(final_month_8.U_max_f, final_month_8.U_max_gerundet_f, 1)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hin((fail_month + 5) Mod 12), row_common.fullcur, final_month_8.A_Hin_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hin((act_month + 5) Mod 12), row_common.fullcur, final_month_8.A_Hin_f)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hout((fail_month + 5) Mod 12), row_common.fullcur, final_month_8.A_Hout_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hout((act_month + 5) Mod 12), row_common.fullcur, final_month_8.A_Hout_f)
 
-      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxload((fail_month + 5) Mod 12), row_common.fullcur, final_month_8.Imaxload_f)
+      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxload((act_month + 5) Mod 12), row_common.fullcur, final_month_8.Imaxload_f)
       gerundet.function_runden(final_month_8.Imaxload_f, final_month_8.Imaxload_gerundet_f, 1)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hover((fail_month + 5) Mod 12), row_common.fullcur, final_month_8.A_Hover_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hover((act_month + 5) Mod 12), row_common.fullcur, final_month_8.A_Hover_f)
 
-      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxmodul((fail_month + 5) Mod 12), row_common.fullcur, final_month_8.Imaxmodul_f)
+      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxmodul((act_month + 5) Mod 12), row_common.fullcur, final_month_8.Imaxmodul_f)
       gerundet.function_runden(final_month_8.Imaxmodul_f, final_month_8.Imaxmodul_gerundet_f, 1)
 
-      datalogger_functions.Soc_data_calculation(row_month_soc((fail_month + 5) Mod 12), row_month_state_averange((fail_month + 5) Mod 12), final_month_8.soc_morning_f, final_month_8.soc_evening_f)
+      datalogger_functions.Soc_data_calculation(row_month_soc((act_month + 5) Mod 12), row_month_state_averange((act_month + 5) Mod 12), final_month_8.soc_morning_f, final_month_8.soc_evening_f)
 
-      datalogger_functions.state_averange_data_calculation(row_month_state_averange((fail_month + 5) Mod 12), final_month_8.load_switch_off_f, final_month_8.fullload_f, final_month_8.modul_overcurrent_f, final_month_8.overcurrent_f, final_month_8.overvoltage_f, final_month_8.overtemp_modul_f, final_month_8.overtemp_load_f)
+      datalogger_functions.state_averange_data_calculation(row_month_state_averange((act_month + 5) Mod 12), final_month_8.load_switch_off_f, final_month_8.fullload_f, final_month_8.modul_overcurrent_f, final_month_8.overcurrent_f, final_month_8.overvoltage_f, final_month_8.overtemp_modul_f, final_month_8.overtemp_load_f)
 
       '' --- Monatstabelle 9 --- 
 
-      datalogger_functions.voltage_data_calculation(row_month_U_min((fail_month + 4) Mod 12), final_value_data.state__2, CX_TYPE, final_month_9.U_min_f)
+      datalogger_functions.voltage_data_calculation(row_month_U_min((act_month + 4) Mod 12), final_value_data.state__2, CX_TYPE, final_month_9.U_min_f)
       gerundet.function_runden(final_month_9.U_min_f, final_month_9.U_min_gerundet_f, 1)
 
-      datalogger_functions.voltage_data_calculation(row_month_U_max((fail_month + 4) Mod 12), final_value_data.state__2, CX_TYPE, final_month_9.U_max_f)
+      datalogger_functions.voltage_data_calculation(row_month_U_max((act_month + 4) Mod 12), final_value_data.state__2, CX_TYPE, final_month_9.U_max_f)
       gerundet.function_runden(final_month_9.U_max_f, final_month_9.U_max_gerundet_f, 1)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hin((fail_month + 4) Mod 12), row_common.fullcur, final_month_9.A_Hin_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hin((act_month + 4) Mod 12), row_common.fullcur, final_month_9.A_Hin_f)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hout((fail_month + 4) Mod 12), row_common.fullcur, final_month_9.A_Hout_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hout((act_month + 4) Mod 12), row_common.fullcur, final_month_9.A_Hout_f)
 
-      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxload((fail_month + 4) Mod 12), row_common.fullcur, final_month_9.Imaxload_f)
+      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxload((act_month + 4) Mod 12), row_common.fullcur, final_month_9.Imaxload_f)
       gerundet.function_runden(final_month_9.Imaxload_f, final_month_9.Imaxload_gerundet_f, 1)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hover((fail_month + 4) Mod 12), row_common.fullcur, final_month_9.A_Hover_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hover((act_month + 4) Mod 12), row_common.fullcur, final_month_9.A_Hover_f)
 
-      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxmodul((fail_month + 4) Mod 12), row_common.fullcur, final_month_9.Imaxmodul_f)
+      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxmodul((act_month + 4) Mod 12), row_common.fullcur, final_month_9.Imaxmodul_f)
       gerundet.function_runden(final_month_9.Imaxmodul_f, final_month_9.Imaxmodul_gerundet_f, 1)
 
-      datalogger_functions.Soc_data_calculation(row_month_soc((fail_month + 4) Mod 12), row_month_state_averange((fail_month + 4) Mod 12), final_month_9.soc_morning_f, final_month_9.soc_evening_f)
+      datalogger_functions.Soc_data_calculation(row_month_soc((act_month + 4) Mod 12), row_month_state_averange((act_month + 4) Mod 12), final_month_9.soc_morning_f, final_month_9.soc_evening_f)
 
-      datalogger_functions.state_averange_data_calculation(row_month_state_averange((fail_month + 4) Mod 12), final_month_9.load_switch_off_f, final_month_9.fullload_f, final_month_9.modul_overcurrent_f, final_month_9.overcurrent_f, final_month_9.overvoltage_f, final_month_9.overtemp_modul_f, final_month_9.overtemp_load_f)
+      datalogger_functions.state_averange_data_calculation(row_month_state_averange((act_month + 4) Mod 12), final_month_9.load_switch_off_f, final_month_9.fullload_f, final_month_9.modul_overcurrent_f, final_month_9.overcurrent_f, final_month_9.overvoltage_f, final_month_9.overtemp_modul_f, final_month_9.overtemp_load_f)
 
       '' --- Monatstabelle 10 --- 
 
-      datalogger_functions.voltage_data_calculation(row_month_U_min((fail_month + 3) Mod 12), final_value_data.state__2, CX_TYPE, final_month_10.U_min_f)
+      datalogger_functions.voltage_data_calculation(row_month_U_min((act_month + 3) Mod 12), final_value_data.state__2, CX_TYPE, final_month_10.U_min_f)
       gerundet.function_runden(final_month_10.U_min_f, final_month_10.U_min_gerundet_f, 1)
 
-      datalogger_functions.voltage_data_calculation(row_month_U_max((fail_month + 3) Mod 12), final_value_data.state__2, CX_TYPE, final_month_10.U_max_f)
+      datalogger_functions.voltage_data_calculation(row_month_U_max((act_month + 3) Mod 12), final_value_data.state__2, CX_TYPE, final_month_10.U_max_f)
       gerundet.function_runden(final_month_10.U_max_f, final_month_10.U_max_gerundet_f, 1)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hin((fail_month + 3) Mod 12), row_common.fullcur, final_month_10.A_Hin_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hin((act_month + 3) Mod 12), row_common.fullcur, final_month_10.A_Hin_f)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hout((fail_month + 3) Mod 12), row_common.fullcur, final_month_10.A_Hout_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hout((act_month + 3) Mod 12), row_common.fullcur, final_month_10.A_Hout_f)
 
-      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxload((fail_month + 3) Mod 12), row_common.fullcur, final_month_10.Imaxload_f)
+      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxload((act_month + 3) Mod 12), row_common.fullcur, final_month_10.Imaxload_f)
       gerundet.function_runden(final_month_10.Imaxload_f, final_month_10.Imaxload_gerundet_f, 1)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hover((fail_month + 3) Mod 12), row_common.fullcur, final_month_10.A_Hover_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hover((act_month + 3) Mod 12), row_common.fullcur, final_month_10.A_Hover_f)
 
-      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxmodul((fail_month + 3) Mod 12), row_common.fullcur, final_month_10.Imaxmodul_f)
+      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxmodul((act_month + 3) Mod 12), row_common.fullcur, final_month_10.Imaxmodul_f)
       gerundet.function_runden(final_month_10.Imaxmodul_f, final_month_10.Imaxmodul_gerundet_f, 1)
 
-      datalogger_functions.Soc_data_calculation(row_month_soc((fail_month + 3) Mod 12), row_month_state_averange((fail_month + 3) Mod 12), final_month_10.soc_morning_f, final_month_10.soc_evening_f)
+      datalogger_functions.Soc_data_calculation(row_month_soc((act_month + 3) Mod 12), row_month_state_averange((act_month + 3) Mod 12), final_month_10.soc_morning_f, final_month_10.soc_evening_f)
 
-      datalogger_functions.state_averange_data_calculation(row_month_state_averange((fail_month + 3) Mod 12), final_month_10.load_switch_off_f, final_month_10.fullload_f, final_month_10.modul_overcurrent_f, final_month_10.overcurrent_f, final_month_10.overvoltage_f, final_month_10.overtemp_modul_f, final_month_10.overtemp_load_f)
+      datalogger_functions.state_averange_data_calculation(row_month_state_averange((act_month + 3) Mod 12), final_month_10.load_switch_off_f, final_month_10.fullload_f, final_month_10.modul_overcurrent_f, final_month_10.overcurrent_f, final_month_10.overvoltage_f, final_month_10.overtemp_modul_f, final_month_10.overtemp_load_f)
 
       '' --- Monatstabelle 11 --- 
 
-      datalogger_functions.voltage_data_calculation(row_month_U_min((fail_month + 2) Mod 12), final_value_data.state__2, CX_TYPE, final_month_11.U_min_f)
+      datalogger_functions.voltage_data_calculation(row_month_U_min((act_month + 2) Mod 12), final_value_data.state__2, CX_TYPE, final_month_11.U_min_f)
       gerundet.function_runden(final_month_11.U_min_f, final_month_11.U_min_gerundet_f, 1)
 
-      datalogger_functions.voltage_data_calculation(row_month_U_max((fail_month + 2) Mod 12), final_value_data.state__2, CX_TYPE, final_month_11.U_max_f)
+      datalogger_functions.voltage_data_calculation(row_month_U_max((act_month + 2) Mod 12), final_value_data.state__2, CX_TYPE, final_month_11.U_max_f)
       gerundet.function_runden(final_month_11.U_max_f, final_month_11.U_max_gerundet_f, 1)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hin((fail_month + 2) Mod 12), row_common.fullcur, final_month_11.A_Hin_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hin((act_month + 2) Mod 12), row_common.fullcur, final_month_11.A_Hin_f)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hout((fail_month + 2) Mod 12), row_common.fullcur, final_month_11.A_Hout_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hout((act_month + 2) Mod 12), row_common.fullcur, final_month_11.A_Hout_f)
 
-      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxload((fail_month + 2) Mod 12), row_common.fullcur, final_month_11.Imaxload_f)
+      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxload((act_month + 2) Mod 12), row_common.fullcur, final_month_11.Imaxload_f)
       gerundet.function_runden(final_month_11.Imaxload_f, final_month_11.Imaxload_gerundet_f, 1)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hover((fail_month + 2) Mod 12), row_common.fullcur, final_month_11.A_Hover_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hover((act_month + 2) Mod 12), row_common.fullcur, final_month_11.A_Hover_f)
 
-      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxmodul((fail_month + 2) Mod 12), row_common.fullcur, final_month_11.Imaxmodul_f)
+      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxmodul((act_month + 2) Mod 12), row_common.fullcur, final_month_11.Imaxmodul_f)
       gerundet.function_runden(final_month_11.Imaxmodul_f, final_month_11.Imaxmodul_gerundet_f, 1)
 
-      datalogger_functions.Soc_data_calculation(row_month_soc((fail_month + 2) Mod 12), row_month_state_averange((fail_month + 2) Mod 12), final_month_11.soc_morning_f, final_month_11.soc_evening_f)
+      datalogger_functions.Soc_data_calculation(row_month_soc((act_month + 2) Mod 12), row_month_state_averange((act_month + 2) Mod 12), final_month_11.soc_morning_f, final_month_11.soc_evening_f)
 
-      datalogger_functions.state_averange_data_calculation(row_month_state_averange((fail_month + 2) Mod 12), final_month_11.load_switch_off_f, final_month_11.fullload_f, final_month_11.modul_overcurrent_f, final_month_11.overcurrent_f, final_month_11.overvoltage_f, final_month_11.overtemp_modul_f, final_month_11.overtemp_load_f)
+      datalogger_functions.state_averange_data_calculation(row_month_state_averange((act_month + 2) Mod 12), final_month_11.load_switch_off_f, final_month_11.fullload_f, final_month_11.modul_overcurrent_f, final_month_11.overcurrent_f, final_month_11.overvoltage_f, final_month_11.overtemp_modul_f, final_month_11.overtemp_load_f)
 
       '' --- Monatstabelle 12 --- 
 
-      datalogger_functions.voltage_data_calculation(row_month_U_min((fail_month + 1) Mod 12), final_value_data.state__2, CX_TYPE, final_month_12.U_min_f)
+      datalogger_functions.voltage_data_calculation(row_month_U_min((act_month + 1) Mod 12), final_value_data.state__2, CX_TYPE, final_month_12.U_min_f)
       gerundet.function_runden(final_month_12.U_min_f, final_month_12.U_min_gerundet_f, 1)
 
-      datalogger_functions.voltage_data_calculation(row_month_U_max((fail_month + 1) Mod 12), final_value_data.state__2, CX_TYPE, final_month_12.U_max_f)
+      datalogger_functions.voltage_data_calculation(row_month_U_max((act_month + 1) Mod 12), final_value_data.state__2, CX_TYPE, final_month_12.U_max_f)
       gerundet.function_runden(final_month_12.U_max_f, final_month_12.U_max_gerundet_f, 1)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hin((fail_month + 1) Mod 12), row_common.fullcur, final_month_12.A_Hin_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hin((act_month + 1) Mod 12), row_common.fullcur, final_month_12.A_Hin_f)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hout((fail_month + 1) Mod 12), row_common.fullcur, final_month_12.A_Hout_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hout((act_month + 1) Mod 12), row_common.fullcur, final_month_12.A_Hout_f)
 
-      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxload((fail_month + 1) Mod 12), row_common.fullcur, final_month_12.Imaxload_f)
+      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxload((act_month + 1) Mod 12), row_common.fullcur, final_month_12.Imaxload_f)
       gerundet.function_runden(final_month_12.Imaxload_f, final_month_12.Imaxload_gerundet_f, 1)
 
-      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hover((fail_month + 1) Mod 12), row_common.fullcur, final_month_12.A_Hover_f)
+      datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_A_Hover((act_month + 1) Mod 12), row_common.fullcur, final_month_12.A_Hover_f)
 
-      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxmodul((fail_month + 1) Mod 12), row_common.fullcur, final_month_12.Imaxmodul_f)
+      datalogger_functions.currents_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_month_Imaxmodul((act_month + 1) Mod 12), row_common.fullcur, final_month_12.Imaxmodul_f)
       gerundet.function_runden(final_month_12.Imaxmodul_f, final_month_12.Imaxmodul_gerundet_f, 1)
 
-      datalogger_functions.Soc_data_calculation(row_month_soc((fail_month + 1) Mod 12), row_month_state_averange((fail_month + 1) Mod 12), final_month_12.soc_morning_f, final_month_12.soc_evening_f)
+      datalogger_functions.Soc_data_calculation(row_month_soc((act_month + 1) Mod 12), row_month_state_averange((act_month + 1) Mod 12), final_month_12.soc_morning_f, final_month_12.soc_evening_f)
 
-      datalogger_functions.state_averange_data_calculation(row_month_state_averange((fail_month + 1) Mod 12), final_month_12.load_switch_off_f, final_month_12.fullload_f, final_month_12.modul_overcurrent_f, final_month_12.overcurrent_f, final_month_12.overvoltage_f, final_month_12.overtemp_modul_f, final_month_12.overtemp_load_f)
+      datalogger_functions.state_averange_data_calculation(row_month_state_averange((act_month + 1) Mod 12), final_month_12.load_switch_off_f, final_month_12.fullload_f, final_month_12.modul_overcurrent_f, final_month_12.overcurrent_f, final_month_12.overvoltage_f, final_month_12.overtemp_modul_f, final_month_12.overtemp_load_f)
 
       Return process_1
 

@@ -6,7 +6,6 @@ Imports System.Text
 Imports System.Runtime.InteropServices
 Imports System.Text.ASCIIEncoding
 Imports SYVETO.Structures
-Imports SYVETO.Functions
 Imports System.Runtime.InteropServices.Marshal
 
 
@@ -70,7 +69,7 @@ Partial Module interface_GSM_Modem
     ''' Queues one byte ahead of any pending output. A call fails, returning zero, while the
     ''' previous byte sent this way is still unsent.
     ''' </summary>
-    Public Declare Function TransmitCommChar Lib "kernel32.dll" (ByVal nCid As IntPtr, ByVal kuk As Byte) As Integer
+    Public Declare Function TransmitCommChar Lib "kernel32.dll" (ByVal nCid As IntPtr, ByVal zeichen As Byte) As Integer
 
     ''' <summary>
     ''' lpStat receives the port's COMSTAT: its flags, the bytes waiting in the input queue and the

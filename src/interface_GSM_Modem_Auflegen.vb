@@ -11,15 +11,15 @@ Partial Module interface_GSM_Modem
     ''' only through transmitted_string, which is appended to and never cleared.
     ''' </summary>
     Public Function function_change_into_command_mode(ByRef transmitted_string As String)
-        Dim total_num_held_bytes() As Byte
+        Dim antwort_bytes() As Byte
         Dim COMMTIMEOUTS As Structures.COMMTIMEOUTS
         Dim DCB As Structures.DCB
 
 
-        Dim hallo_kitten As System.Text.Encoding
-        hallo_kitten = System.Text.Encoding.GetEncoding(1252)
-        uartvalues_area = hallo_kitten.GetBytes("aaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaa")
-        dataloggervalues_area = hallo_kitten.GetBytes("aaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaa")
+        Dim Windows1252 As System.Text.Encoding
+        Windows1252 = System.Text.Encoding.GetEncoding(1252)
+        uartvalues_area = Windows1252.GetBytes("aaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaa")
+        dataloggervalues_area = Windows1252.GetBytes("aaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaa")
 
         GetCommState(handlenumber, DCB)
         ' 28 is the Win32 DCB size. It has to match the layout of Structures.DCB.
@@ -74,8 +74,8 @@ Partial Module interface_GSM_Modem
 
         SetCommTimeouts(handlenumber, COMMTIMEOUTS)
 
-        ReDim total_num_held_bytes(0 To 2)
-        total_num_held_bytes = hallo_kitten.GetBytes("aa")
+        ReDim antwort_bytes(0 To 2)
+        antwort_bytes = Windows1252.GetBytes("aa")
 
         ' The three '+' go out back to back with no CR, so the modem sees the bare escape sequence
         ' that switches it from data to command mode. WriteFile waits until the port has taken
@@ -87,12 +87,12 @@ Partial Module interface_GSM_Modem
 
         ' This is a synchronous read of 2 bytes. If fewer arrive within the timeout, the untouched
         ' slots keep their prefill bytes, and those are converted and appended too.
-        ReadFile(handlenumber, total_num_held_bytes, 2, 0, lpOverlapped)
+        ReadFile(handlenumber, antwort_bytes, 2, 0, lpOverlapped)
 
 
         'Writing screen-text-buffers:
-        transmitted_string = transmitted_string + Ascii_string_converter(total_num_held_bytes(0))
-        transmitted_string = transmitted_string + Ascii_string_converter(total_num_held_bytes(1))
+        transmitted_string = transmitted_string + Ascii_string_converter(antwort_bytes(0))
+        transmitted_string = transmitted_string + Ascii_string_converter(antwort_bytes(1))
 
     End Function
 
@@ -102,15 +102,15 @@ Partial Module interface_GSM_Modem
     ''' transmitted_string is appended to and never cleared.
     ''' </summary>
     Public Function function_hang_up(ByRef transmitted_string As String)
-        Dim total_num_held_bytes() As Byte
+        Dim antwort_bytes() As Byte
         Dim COMMTIMEOUTS As Structures.COMMTIMEOUTS
         Dim DCB As Structures.DCB
 
 
-        Dim hallo_kitten As System.Text.Encoding
-        hallo_kitten = System.Text.Encoding.GetEncoding(1252)
-        uartvalues_area = hallo_kitten.GetBytes("aaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaa")
-        dataloggervalues_area = hallo_kitten.GetBytes("aaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaa")
+        Dim Windows1252 As System.Text.Encoding
+        Windows1252 = System.Text.Encoding.GetEncoding(1252)
+        uartvalues_area = Windows1252.GetBytes("aaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaa")
+        dataloggervalues_area = Windows1252.GetBytes("aaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaa")
 
         GetCommState(handlenumber, DCB)
         DCB.DCBlength = 28          'The length, in bytes, of the structure. This member must be initialized to the size, in bytes, of the DCB structure.
@@ -155,37 +155,37 @@ Partial Module interface_GSM_Modem
 
         SetCommTimeouts(handlenumber, COMMTIMEOUTS)
 
-        ReDim total_num_held_bytes(0 To 2)
-        total_num_held_bytes = hallo_kitten.GetBytes("aa")
+        ReDim antwort_bytes(0 To 2)
+        antwort_bytes = Windows1252.GetBytes("aa")
 
         ' Each command character is sent alone and one byte is read back before the next one. The
         ' reply bytes line up with the characters only if the modem echoes. For example, with full
         ' echo the string gains " A T H 0 <" followed by whatever byte came after the echoed CR.
         TransmitCommChar(handlenumber, Asc("A"))
-        ReadFile(handlenumber, total_num_held_bytes, 1, 0, lpOverlapped)
-        transmitted_string = transmitted_string + " " + Ascii_string_converter(total_num_held_bytes(0))
+        ReadFile(handlenumber, antwort_bytes, 1, 0, lpOverlapped)
+        transmitted_string = transmitted_string + " " + Ascii_string_converter(antwort_bytes(0))
 
         TransmitCommChar(handlenumber, Asc("T"))
-        ReadFile(handlenumber, total_num_held_bytes, 1, 0, lpOverlapped)
-        transmitted_string = transmitted_string + " " + Ascii_string_converter(total_num_held_bytes(0))
+        ReadFile(handlenumber, antwort_bytes, 1, 0, lpOverlapped)
+        transmitted_string = transmitted_string + " " + Ascii_string_converter(antwort_bytes(0))
 
         TransmitCommChar(handlenumber, Asc("H"))
-        ReadFile(handlenumber, total_num_held_bytes, 1, 0, lpOverlapped)
-        transmitted_string = transmitted_string + " " + Ascii_string_converter(total_num_held_bytes(0))
+        ReadFile(handlenumber, antwort_bytes, 1, 0, lpOverlapped)
+        transmitted_string = transmitted_string + " " + Ascii_string_converter(antwort_bytes(0))
 
         TransmitCommChar(handlenumber, Asc("0"))
-        ReadFile(handlenumber, total_num_held_bytes, 1, 0, lpOverlapped)
-        transmitted_string = transmitted_string + " " + Ascii_string_converter(total_num_held_bytes(0))
+        ReadFile(handlenumber, antwort_bytes, 1, 0, lpOverlapped)
+        transmitted_string = transmitted_string + " " + Ascii_string_converter(antwort_bytes(0))
 
         TransmitCommChar(handlenumber, &HD)
         ' After the carriage return two bytes are read: the echoed CR and the byte that follows
         ' it. Only the first of them gets a leading space.
-        ReadFile(handlenumber, total_num_held_bytes, 2, 0, lpOverlapped)
-        transmitted_string = transmitted_string + " " + Ascii_string_converter(total_num_held_bytes(0))
+        ReadFile(handlenumber, antwort_bytes, 2, 0, lpOverlapped)
+        transmitted_string = transmitted_string + " " + Ascii_string_converter(antwort_bytes(0))
 
 
         'Writing screen-text-buffers:
-        transmitted_string = transmitted_string + Ascii_string_converter(total_num_held_bytes(1))
+        transmitted_string = transmitted_string + Ascii_string_converter(antwort_bytes(1))
 
     End Function
 

@@ -176,18 +176,18 @@ Partial Module interface_GSM_Modem
 
     '------------- Function checking Bytes in Queue----------------------------------------
     Public Function function_bytes_in_Queue(ByRef number_bytes_in_Queue As String)
-        Dim unsigned As Int32
-        Dim bytes_in_Queue_unsigned As Int32
+        Dim ergebnis_ClearCommError As Int32
+        Dim bytes_in_Queue As Int32
         Dim comstat(2) As Int32
         ' The byte count is the second field of the port's COMSTAT, and the call's return value is
         ' kept separately.
-        unsigned = ClearCommError(handlenumber, 0, comstat)
-        bytes_in_Queue_unsigned = comstat(1)
+        ergebnis_ClearCommError = ClearCommError(handlenumber, 0, comstat)
+        bytes_in_Queue = comstat(1)
         ' The report holds two numbers: the byte count, then the raw return value of
         ' ClearCommError.
-        number_bytes_in_Queue = "Bytes in Queue: " & bytes_in_Queue_unsigned & "  Mistakenumber: " & unsigned
+        number_bytes_in_Queue = "Bytes in Queue: " & bytes_in_Queue & "  Mistakenumber: " & ergebnis_ClearCommError
     End Function
-    '------------------------- Function Receive a frame from RFID-Reader  Uart ------------------
+    '------------------------- Function Receive a frame from the controller's uart ---------
 
     Public Function function_Uartwerte(ByRef uart_string As String)
 
@@ -245,7 +245,7 @@ Partial Module interface_GSM_Modem
         ' The frame length depends on byte 55 of dataloggervalues_area. If it equals &H46, 63
         ' bytes are read and neuer_Regler becomes False. Otherwise 79 bytes are read and
         ' neuer_Regler becomes True.
-        If ((dataloggervalues_area(55) = &H46) And (dataloggervalues_area(55) = &H46)) Then
+        If dataloggervalues_area(55) = &H46 Then
             Read_bytes_from_queue = 0
             ' ReadFile returns after 63 bytes or after 5000 ms. Read_bytes_from_queue then holds
             ' the count actually received.

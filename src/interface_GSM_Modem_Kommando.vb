@@ -14,7 +14,7 @@ Partial Module interface_GSM_Modem
         Dim DCB As Structures.DCB
         Dim osread As Structures.OVERLAPPED
         Dim TimeOuts As Structures.COMMTIMEOUTS
-        Dim entwederoder As Integer '(Define_entwederOder CB_Hotkeys)
+        Dim Funktionsausfuehrung As Integer
         Dim Windows1252 As Text.Encoding = Text.Encoding.GetEncoding(1252)
         ' Every call replaces the shared arrays Structures.uartvalues_area and
         ' Structures.dataloggervalues_area with new arrays filled with "a" (byte 97 in
@@ -1445,6 +1445,6 @@ retransmit_morning:
             TransmitCommChar(handlenumber, Asc("0"))
             ReadFile(handlenumber, v_0, 1, nBytes, osread)
         End If
-        Return entwederoder
+        Return Funktionsausfuehrung
     End Function
 End Module

@@ -394,13 +394,13 @@ Module uarts_function
     End Function
 
     Public Function function_genauer_Modulstrom(ByVal genauer_Modulstrom_roh As Integer, ByVal typ As String, ByRef genauer_Modulstrom_ergebnis As Double) As Double
-        Dim real_modulstromstrom As Integer = 0
+        Dim real_modulstrom As Integer = 0
 
-        If typ = "10 A" Then real_modulstromstrom = 10
-        If typ = "20 A" Then real_modulstromstrom = 20
-        If typ = "40 A" Then real_modulstromstrom = 40
+        If typ = "10 A" Then real_modulstrom = 10
+        If typ = "20 A" Then real_modulstrom = 20
+        If typ = "40 A" Then real_modulstrom = 40
         ' Same scaling as the load current: raw 255 at "40 A" gives 40.0.
-        genauer_Modulstrom_ergebnis = Math.Round(genauer_Modulstrom_roh / 255 * real_modulstromstrom, 1)
+        genauer_Modulstrom_ergebnis = Math.Round(genauer_Modulstrom_roh / 255 * real_modulstrom, 1)
         Return genauer_Modulstrom_ergebnis
 
     End Function
