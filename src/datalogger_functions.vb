@@ -423,12 +423,12 @@ Module Daten_laden_speichern
             ' OpenOrCreate with Write does not truncate. A new file gets the header; on an
             ' existing file the first line is overwritten with the same text. If the header text
             ' changes length, the first data row is overwritten or left partly in place.
-            Dim filestream15 As New System.IO.FileStream(Datenname_1, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Write)
-            Dim newtextfile15 As New System.IO.StreamWriter(filestream15)
-            newtextfile15.WriteLine("zeilennr;Datum;Versionsnumber;Soc;disconadj;battery voltage;ladeend;state__1;state__2;Load_ah_day;PV_ah_day;Load_ah_day;anzeit;nighthours;nightlenght;specbits__1;specbits__2;tempint_f;tempext_f;genauer_Modulstrom;genauer_Laststrom;surpluscurrent;type_f")
-            newtextfile15.Close()
+            Dim filestream_kopfzeile As New System.IO.FileStream(Datenname_1, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Write)
+            Dim textfile_kopfzeile As New System.IO.StreamWriter(filestream_kopfzeile)
+            textfile_kopfzeile.WriteLine("zeilennr;Datum;Versionsnumber;Soc;disconadj;battery voltage;ladeend;state__1;state__2;Load_ah_day;PV_ah_day;Load_ah_day;anzeit;nighthours;nightlenght;specbits__1;specbits__2;tempint_f;tempext_f;genauer_Modulstrom;genauer_Laststrom;surpluscurrent;type_f")
+            textfile_kopfzeile.Close()
 
-            Dim date1 As String = "a"
+            Dim gelesene_zeile As String = "a"
             Dim zeilennummer As Integer = 0
             ' The header write above always leaves the file in place, so this branch always runs.
             ' The count starts at 1 and adds one per ReadLine, including the last read that
@@ -438,8 +438,8 @@ Module Daten_laden_speichern
                 zeilennummer = 1
                 fileInp = New FileStream(Datenname_1, FileMode.Open, FileAccess.Read) 'datalogger
                 Dim srReader As StreamReader = New StreamReader(fileInp)               'datalogger
-                While date1 <> ""
-                    date1 = srReader.ReadLine()
+                While gelesene_zeile <> ""
+                    gelesene_zeile = srReader.ReadLine()
                     zeilennummer = zeilennummer + 1
                 End While
                 fileInp.Close()
@@ -450,21 +450,21 @@ Module Daten_laden_speichern
             ' here and 1 in the written zeilennr. With k rows already present, the new row is
             ' numbered k+1.
             zeilennummer = zeilennummer - 1
-            Dim filestream123203 As New System.IO.FileStream(Datenname_1, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Write)
-            Dim newtextfile123203 As New System.IO.StreamWriter(filestream123203)
+            Dim filestream_datenzeile As New System.IO.FileStream(Datenname_1, System.IO.FileMode.OpenOrCreate, System.IO.FileAccess.Write)
+            Dim textfile_datenzeile As New System.IO.StreamWriter(filestream_datenzeile)
             ' Seeking to the end appends the row after all existing lines instead of writing over
             ' the header.
-            newtextfile123203.BaseStream.Seek(0, SeekOrigin.End)
-            Dim date1_ As Date = Date.Now
+            textfile_datenzeile.BaseStream.Seek(0, SeekOrigin.End)
+            Dim datum As Date = Date.Now
             ' Load_ah_day_f is written twice to match the two Load_ah_day columns in the header,
             ' so change both lists together. Date.Now is formatted with the current culture.
-            newtextfile123203.WriteLine(zeilennummer - 1 & ";" & date1_ & ";" & datensatz.versionsnumber_f & ";" & datensatz.Soc_f & ";" & _
+            textfile_datenzeile.WriteLine(zeilennummer - 1 & ";" & datum & ";" & datensatz.versionsnumber_f & ";" & datensatz.Soc_f & ";" & _
                                        datensatz.disconadj_gerundet_f & ";" & datensatz.voltage_gerundet_f & ";" & datensatz.ladeend_gerundet_f & ";" & _
                                        datensatz.state__1 & ";" & datensatz.state__2 & ";" & datensatz.Load_ah_day_f & ";" & datensatz.PV_ah_day_f & ";" & _
                                        datensatz.Load_ah_day_f & ";" & datensatz.anzeit_f & ";" & datensatz.nighthours_f & ";" & datensatz.nightlenght_f & ";" & _
                                        datensatz.specbits__1 & ";" & datensatz.specbits__2 & ";" & datensatz.tempint_f & ";" & datensatz.tempext_f & ";" & _
                                        datensatz.genauer_Modulstrom_f & ";" & datensatz.genauer_Laststrom_f & ";" & datensatz.surpluscurrent_f & ";" & datensatz.type_f)
-            newtextfile123203.Close()
+            textfile_datenzeile.Close()
         Else
 
         End If
