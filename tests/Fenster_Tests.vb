@@ -18,8 +18,8 @@ Public MustInherit Class Mit_Hauptfenster
 End Class
 
 ''' <summary>
-''' The jobs that need no device: the settings' bit edits, no controller, Print, Save and Version,
-''' each through the main window where the program joins it.
+''' What the program does without a device: the settings' bit edits, no controller, Print, Save
+''' and Version, each through the main window.
 ''' </summary>
 Public Class Fenster_Tests
     Inherits Mit_Hauptfenster

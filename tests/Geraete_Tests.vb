@@ -56,7 +56,7 @@ Friend Class Geraet
 End Class
 
 ''' <summary>
-''' The jobs that talk to a controller, through the main window as a user works it, on the
+''' What the program does with a controller, through the main window as a user works it, on the
 ''' stand-ins of a CX controller and a GSM modem.
 ''' </summary>
 Public Class Geraete_Tests

@@ -1,7 +1,7 @@
 ''' <summary>
-''' Stand-in for a CX/CXN solar charge controller (a device, not rebuilt): it holds the 256-byte
-''' data logger image and the uart values, answers "!" and " " from them and applies every
-''' command frame to them, so that the next read shows what was sent.
+''' Stand-in for a CX/CXN solar charge controller: it holds the 256-byte data logger image and
+''' the uart values, answers "!" and " " from them and applies every command frame to them, so
+''' that the next read shows what was sent.
 ''' </summary>
 Public Class CX_Regler
 

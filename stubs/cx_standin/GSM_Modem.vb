@@ -1,7 +1,7 @@
 ''' <summary>
-''' Stand-in for the GSM modem in front of a CX controller (a device, not rebuilt). In command
-''' mode it echoes every byte and answers each AT command line; ATD connects it, and then it
-''' passes every byte through to the controller until "+++" returns it to command mode.
+''' Stand-in for the GSM modem in front of a CX controller. In command mode it echoes every byte
+''' and answers each AT command line; ATD connects it, and then it passes every byte through to
+''' the controller until "+++" returns it to command mode.
 ''' </summary>
 Public Class GSM_Modem
 
