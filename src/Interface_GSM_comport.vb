@@ -101,7 +101,7 @@ Module Interface_GSM_comport
 
         Dim timeout_time_1 As Integer
         Dim timeout_time_2 As Integer
-        Dim timeoutlanguage_1 As Integer
+        Dim anzahl_echowiederholung As Integer
 
         Dim anzahl_empfangswiederhlung As Integer
 
@@ -117,7 +117,7 @@ Module Interface_GSM_comport
 
         timeout_time_1 = 5000
         timeout_time_2 = 5000
-        timeoutlanguage_1 = 2
+        anzahl_echowiederholung = 2
         anzahl_empfangswiederhlung = 20
 
         ' The values above are always replaced by these settings. If
@@ -125,7 +125,7 @@ Module Interface_GSM_comport
         ' send ends in 2.
         timeout_time_1 = echowartezeit_vorgabe
         timeout_time_2 = antwortwartezeit_vorgabe
-        timeoutlanguage_1 = wiederholungen_warten_auf_echo_vorgabe
+        anzahl_echowiederholung = wiederholungen_warten_auf_echo_vorgabe
         anzahl_empfangswiederhlung = wiederholungen_warten_auf_antwort_vorgabe
 
         'prüft ob Port bereits offen
@@ -279,9 +279,9 @@ Module Interface_GSM_comport
 
                             End If
 
-                            ' Reads up to timeoutlanguage_1 times. Bytes that differ from the sent
-                            ' one are dropped until it comes back.
-                            While ((puffer_write(0) <> puffer_byte(0)) And (number_whiletimes < timeoutlanguage_1))
+                            ' Reads up to anzahl_echowiederholung times. Bytes that differ from the
+                            ' sent one are dropped until it comes back.
+                            While ((puffer_write(0) <> puffer_byte(0)) And (number_whiletimes < anzahl_echowiederholung))
 
                                 ReadFile(handlenumber, puffer_byte, 1, antwort_length, os_set)
 
