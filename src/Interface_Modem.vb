@@ -36,8 +36,8 @@ Module Interface_Modem
         ' fill keep the byte 97.
         Bytereader = Windows1252.GetBytes("aaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaaa")
 
-        Dim x2 As Structures.OVERLAPPED
-        ReadFile(Structures.handlenumber_modem, Bytereader, 67, 0, x2)
+        Dim overl As Structures.OVERLAPPED
+        ReadFile(Structures.handlenumber_modem, Bytereader, 67, 0, overl)
 
         ' Joining Byte values with & writes each one as decimal text with no separator. For
         ' example, bytes 79, 75, 13 give "797513", not "OK". Only bytes 0 to 59 are used.
@@ -101,12 +101,12 @@ Module Interface_Modem
         cmsettings.WriteTotalTimeoutMultiplier = 0
         cmsettings.WriteTotalTimeoutConstant = 0
         SetCommTimeouts(Structures.handlenumber_modem, cmsettings)
-        Dim x As Structures.OVERLAPPED
-        x.Internal = 0
-        x.InternalHigh = 0
-        x.offset = 0
-        x.OffsetHigh = 0
-        x.hEvent = 0
+        Dim overl As Structures.OVERLAPPED
+        overl.Internal = 0
+        overl.InternalHigh = 0
+        overl.offset = 0
+        overl.OffsetHigh = 0
+        overl.hEvent = 0
         Dim Laengestring As Integer = sendstring.Length
         i = 0
         ' The ASCII codes 65, 84, 68 send "ATD", so sendstring should hold only the number and
@@ -141,7 +141,7 @@ Module Interface_Modem
         ' The read returns when 87 bytes have arrived or after the 1000 ms set above. The
         ' bytes-read count is discarded, so stale filler bytes cannot be told apart from
         ' received ones.
-        ReadFile(Structures.handlenumber_modem, Antwortbuffer, 87, 0, x)
+        ReadFile(Structures.handlenumber_modem, Antwortbuffer, 87, 0, overl)
         System.Diagnostics.Debug.WriteLine("  ")
         ' Each line prints one reply byte as a decimal value for the debug output.
         System.Diagnostics.Debug.WriteLine("Modemantwort (0): " & Antwortbuffer(0))
