@@ -130,8 +130,8 @@ Module final_variables
 
       datalogger_functions.ampere_hours_data_calculation(neuer_Regler, final_value_datalogger.typ_f, row_common.load_ah, row_common.fullcur, final_common.load_ah_f)
 
-      ' act_day, act_week, weeks_in_act_month and act_month are all derived from this copy, so it
-      ' must be set before the history section.
+      ' act_day, act_week and act_month are all derived from this copy, so it must be set before
+      ' the history section.
       final_common.number_of_days_f = row_common.number_of_days
 
       '''''''    Funktion für Seriennummer -----(aus Binärdaten)
@@ -698,17 +698,15 @@ Module final_variables
 
       ' Mod binds tighter than the minus. The numerator is therefore the day count rounded down to
       ' a multiple of 7, and the "/" division is exact even though it yields a Double that is then
-      ' converted to Integer. number_of_weeks on the line above is the count of completed weeks,
-      ' and weeks_in_act_month is that count Mod 4, the same value as act_week. Example: 200 days
-      ' gives 200 Mod 7 = 4, (200 - 4) / 7 = 28 weeks, and 28 Mod 4 = 0.
-      Dim weeks_in_act_month As Integer = (final_common.number_of_days_f - final_common.number_of_days_f Mod 7) / 7 Mod 4
-
+      ' converted to Integer. number_of_weeks is the count of completed weeks, and act_week above
+      ' is that count Mod 4. Example: 200 days gives 200 Mod 7 = 4, (200 - 4) / 7 = 28 weeks, and
+      ' 28 Mod 4 = 0.
       ' A month slot here is a block of four completed weeks, that is 28 days. The slot moves
-      ' every 28 days and wraps after 12 blocks, which is 336 days. Subtracting weeks_in_act_month
-      ' first makes the division by 4 exact. Example: 200 days gives 28 weeks, and (28 - 0) / 4 =
-      ' 7, 7 Mod 12 = 7, so month table 1 reads row_month_7. With 10 days, (1 - 1) / 4 = 0, which
-      ' is slot 0 and holds row_month_12.
-      Dim act_month As Integer = (number_of_weeks - weeks_in_act_month) / 4 Mod 12
+      ' every 28 days and wraps after 12 blocks, which is 336 days. Subtracting act_week first
+      ' makes the division by 4 exact. Example: 200 days gives 28 weeks, and (28 - 0) / 4 = 7, 7
+      ' Mod 12 = 7, so month table 1 reads row_month_7. With 10 days, (1 - 1) / 4 = 0, which is
+      ' slot 0 and holds row_month_12.
+      Dim act_month As Integer = (number_of_weeks - act_week) / 4 Mod 12
 
       Dim row_month_U_min(0 To 11) As Integer
 
